@@ -197,7 +197,7 @@ Partial Module Module1
         Dim str_n As String = ""
 
         ak = 0 : str_xval = "" : str_n = "" : k = 0 : amax = 0 : x = 0 : e = 0
-        nn = Timer
+        nn = DateAndTime.Timer
 
         ' An unset Geta_mod2_Int_array_test converts to 0, which is taken as one pass.
         Dim na As Integer = Geta_mod2_Int_array_test : If na = 0 Then na = 1

@@ -34,7 +34,7 @@ Partial Module Module1
 
         bd = 0
         Dim Timerstart
-        Timerstart = Timer
+        Timerstart = DateAndTime.Timer
         Dim ntest As Integer = GCD_array_test
         Dim restime
 
@@ -162,7 +162,7 @@ Partial Module Module1
 10:     Next
         ' This replaces any earlier ierr, including 1 from the step limit.
         If GCD_array_test > 0 Then
-            restime = (Timer - Timerstart) * 1000 / GCD_array_test
+            restime = (DateAndTime.Timer - Timerstart) * 1000 / GCD_array_test
 
             ierr = 99
         End If
@@ -204,7 +204,7 @@ Partial Module Module1
 
 
         bd = 0
-        BTimerstart = Timer
+        BTimerstart = DateAndTime.Timer
         Dim ntest As Integer = GCD_array_test
 
         If ntest = 0 Then ntest = 1
@@ -288,7 +288,7 @@ Partial Module Module1
             End If
 10:     Next
         If GCD_array_test > 0 Then
-            restime = (Timer - BTimerstart) * 1000 / GCD_array_test
+            restime = (DateAndTime.Timer - BTimerstart) * 1000 / GCD_array_test
 
             ierr = 99
         End If

@@ -56,7 +56,7 @@ Partial Module Module1
 ' Each jump back here runs one Euclidean step; lc counts the steps.
 ETRY:
                     timeit = timeit + 1
-                    time1 = Timer
+                    time1 = DateAndTime.Timer
                     ' Each call repeats 10000 times, so time2 is milliseconds per call: 0.5 s
                     ' elapsed gives 500 / 10000 = 0.05 ms.
                     For test = 1 To 10000
@@ -75,13 +75,13 @@ ETRY:
                         Array_Asci(j, r, t)
                         Array_Asci(i, q, t)
                     Next
-                    time2 = ((Timer - time1) * 1000) / 10000
+                    time2 = ((DateAndTime.Timer - time1) * 1000) / 10000
                     lc = lc + 1
                     ' h and f are cleared so the product and difference lengths do not carry over
                     ' from an earlier step.
                     h = 0
                     f = 0
-                    time1 = Timer
+                    time1 = DateAndTime.Timer
                     For v = 1 To 10000
                         ' The quotient j times the divisor c, subtracted from a, rebuilds the
                         ' remainder into e with length f.
@@ -89,7 +89,7 @@ ETRY:
                         Sub_array(a, b, g, h, e, f)
                         Array_Asci(e, f, t)
                     Next
-                    time2 = ((Timer - time1) * 1000) / 10000
+                    time2 = ((DateAndTime.Timer - time1) * 1000) / 10000
                     ' The first pass always returns here with ierr 99, unless the zero check above
                     ' has already ended it.
                     If timeit = 1 Then
@@ -187,7 +187,7 @@ ETRY:
                     End If
 ETRY:
                     timeit = timeit + 1
-                    time1 = Timer
+                    time1 = DateAndTime.Timer
                     For test = 1 To 10000
                         Array_Int_Asci(a, e, t, ierr)
                         Array_Int_Asci(b, f, t, ierr)
@@ -204,10 +204,10 @@ ETRY:
                         Array_Int_Asci(j, r, t, ierr)
                         Array_Int_Asci(i, q, t, ierr)
                     Next
-                    time2 = ((Timer - time1) * 1000) / 10000
+                    time2 = ((DateAndTime.Timer - time1) * 1000) / 10000
                     lc = lc + 1
                     h = 0
-                    time1 = Timer
+                    time1 = DateAndTime.Timer
                     For v = 1 To 10000
                         Mul_Int_array(j, r, b, f, d, h)
                         ' g is reset on every repetition because Sub_Int_array writes the result
@@ -216,7 +216,7 @@ ETRY:
                         Sub_Int_array(a, e, d, h, c, g, ierr)
                         Array_Int_Asci(c, g, t, ierr)
                     Next
-                    time2 = ((Timer - time1) * 1000) / 10000
+                    time2 = ((DateAndTime.Timer - time1) * 1000) / 10000
                     If timeit = 1 Then
                         ierr = 99
                         Exit Sub
