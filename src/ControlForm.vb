@@ -202,7 +202,7 @@ L0:
 
     End Sub
 
-    Private Sub TDtest_Click(sender As Object, e As EventArgs)
+    Private Sub TDtest_Click(sender As Object, e As EventArgs) Handles TDtest.Click
         Dim itdtest As Integer = Val(TDtest.Text)
         itdtest = itdtest * -1
         TDtest.Text = Str(itdtest)
@@ -237,7 +237,7 @@ L0:
 
     End Sub
 
-    Private Sub TNproc_Click(sender As Object, e As EventArgs)
+    Private Sub TNproc_Click(sender As Object, e As EventArgs) Handles TNproc.Click
         Dim inproc As Integer = Val(TNproc.Text)
         inproc = inproc + 1
         If inproc > 4 Then
@@ -260,7 +260,7 @@ L0:
 
     End Sub
 
-    Private Sub Tpm1_Enter(sender As Object, e As EventArgs)
+    Private Sub Tpm1_Enter(sender As Object, e As EventArgs) Handles Tpm1.Enter
         Str_Enter = "Tpm1"
     End Sub
 
@@ -277,7 +277,7 @@ L0:
         End If
     End Sub
 
-    Private Sub Tpm2_Enter(sender As Object, e As EventArgs)
+    Private Sub Tpm2_Enter(sender As Object, e As EventArgs) Handles Tpm2.Enter
         Str_Enter = "Tpm2"
 
     End Sub
@@ -574,7 +574,7 @@ L0:
 
     End Sub
 
-    Private Sub Ttest_Enter(sender As Object, e As EventArgs)
+    Private Sub Ttest_Enter(sender As Object, e As EventArgs) Handles Ttest.Enter
         Str_Enter = "Ttest"
 
     End Sub
@@ -600,7 +600,7 @@ L0:
         Exit Sub
     End Sub
 
-    Private Sub Tx_Click(sender As Object, e As EventArgs)
+    Private Sub Tx_Click(sender As Object, e As EventArgs) Handles Tx.Click
         If (Tx.Text = 2) Then
             Tx.Text = 10
         Else

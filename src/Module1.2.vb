@@ -490,7 +490,7 @@ Partial Module Module1
             ControlForm.TGetaLoop0.Text = Str(iloop)
 
             str_cA = "0"
-            str_rm1 = "1" = 1
+            str_rm1 = "1"
             jerr = 0
 
             ' A value other than "0" in Ta0 seeds str_rm1 with 2^a0 mod n for the Geta

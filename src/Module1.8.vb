@@ -476,7 +476,7 @@ Partial Module Module1
             End If
 
 
-        Loop Until pos = l Or loopf = 1
+        Loop Until pos >= l Or loopf = 1
 
         l = Len(ain1)
 

@@ -1047,6 +1047,7 @@ L10WAIT:
         prn_endx = 0
         For i1 = 1 To npmax
             pr_end(i1) = 0
+            prn_end(i1) = 0
             nnout(i1) = CStr(0)
         Next i1
         If trace = 1 Then Array_Int_Asci(xval_pp, lxval_pp, sdif, ierr)

@@ -208,7 +208,7 @@ Public Class MonitorForm
 
     End Sub
 
-    Private Sub MonitorForm_Load(sender As Object, e As EventArgs)
+    Private Sub MonitorForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Size is the loop count scaled by the load percentage. For example, a count of 1000 at
         ' load 50 gives 500, and at the default load of 100 each slot gets the full count.
         TBasize1.Text = Val(ControlForm.Tloopcnt.Text) * Val(TBload1.Text) / 100
