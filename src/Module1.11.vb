@@ -140,7 +140,7 @@ Partial Module Module1
             If (rest(lrest) < 0) Then
                 ' The estimate overshot, so one is taken from the lowest element and rest is
                 ' recomputed once.
-                quot(1) = quot(1) - 1
+                Sub_Int_array(quot, lquot, ione, lone, quot, lquot, ierr)
                 Array_Int_Asci(quot, lquot, b_scr, ierr)
                 Mul_Int_array(quot, lquot, b, j1, e, p5)
                 Array_Int_Asci(e, p5, c2, ierr)
@@ -188,7 +188,7 @@ Partial Module Module1
         ' A still-negative rest costs one more unit off quot, and ierr is cleared here even if it
         ' was 6.
         If (rest(lrest) < 0) Then
-            quot(1) = quot(1) - 1
+            Sub_Int_array(quot, lquot, ione, lone, quot, lquot, ierr)
             Mul_Int_array(quot, lquot, b, j1, e, p5)
             Sub_Int_array(a, n1, e, p5, rest, lrest, ierr)
             Array_Int_Asci(rest, lrest, a_scr, ierr)

@@ -359,6 +359,7 @@ Partial Module Module1
         Sub_Int_array(in1, lin1, p5, deg3, prest, lrest, ierr)
         If (disperr = 1) Then Print_Int_array("Sqr_Int_array " & Str(i) & " prest", prest, lrest + 1)
         '
+        Dim istart As Integer = i
         Do
             i = i + 1
             Div_Int_array(in1, lin1, rem1, deg2, quot, lquot, prest, lrest, ierr)
@@ -382,17 +383,20 @@ Partial Module Module1
             Array_Int_Asci(prest, lrest, xb3, ierr)
 
 
-            ' The comparison must run before the copy below overwrites rem1. A result of 0 or 1
-            ' means the new estimate is no smaller than the old one, which ends the descent, and
-            ' rem1 still takes the new estimate on that pass.
+            ' The comparison must run before the copy below overwrites rem1. A result of 1 means
+            ' the new estimate is smaller than the old one. After the first pass the estimate is at
+            ' or above the root, so a new one that is no smaller ends the descent and the old one
+            ' is kept.
             cond% = Test_Abs_Int_array(rem1, deg2, [rem], lrem)
-            For j = 0 To deg2
-                rem1(j) = [rem](j)
-            Next j
-            deg2 = lrem
+            If (cond > 0) Or (i = istart + 1) Then
+                For j = 0 To lrem
+                    rem1(j) = [rem](j)
+                Next j
+                deg2 = lrem
+            End If
             If (disperr = 1) Then Print_Int_array("Sqr_Int_array " & Str(i) & " cond " & Str(cond) & " rem1  ", rem1, deg2)
 
-        Loop Until ((cond >= 0) Or (i = 10))
+        Loop Until ((cond <= 0) And (i > istart + 1)) Or (i = 10)
 
         'get remainder
         Mul_Int_array(rem1, deg2, rem1, deg2, p5, deg3)

@@ -137,11 +137,11 @@ Partial Module Module1
                 ' Adding the slot before dividing folds the sum and the split into one remainder
                 ' and quotient.
                 temp = in1(i) * in2(j) + tmp_array(k)
-                offset = Int(temp / pow)
+                offset = temp \ pow
                 carry = temp - offset * pow
                 tmp_array(k) = carry
                 temp = tmp_array(k + 1) + offset
-                offset = Int(temp / pow)
+                offset = temp \ pow
                 carry = temp - offset * pow
                 tmp_array(k + 1) = carry
                 tmp_array(k + 2) = tmp_array(k + 2) + offset
