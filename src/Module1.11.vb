@@ -138,8 +138,8 @@ Partial Module Module1
             'In such a case, quot is adjusted to quot=quot-1 and rest recomputed.
             'Sometimes this can be a problem due to rounding and conversions from int-to-fp-to-int arrays.
             If (rest(lrest) < 0) Then
-                ' The estimate overshot, so one is taken from the lowest element and rest is
-                ' recomputed once.
+                ' The estimate overshot, so one is subtracted from quot, borrowing across elements,
+                ' and rest is recomputed once.
                 Sub_Int_array(quot, lquot, ione, lone, quot, lquot, ierr)
                 Array_Int_Asci(quot, lquot, b_scr, ierr)
                 Mul_Int_array(quot, lquot, b, j1, e, p5)
