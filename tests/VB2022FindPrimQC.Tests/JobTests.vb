@@ -183,7 +183,6 @@ Public Class JobTests
 
     <Fact>
     Sub MonitorButtonRefreshesTheStates()
-        Dim f = Form()
         Dim m = Monitor()
         Defaults()
         Run("33478079", "36746063")
