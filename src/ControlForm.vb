@@ -593,10 +593,6 @@ L0:
 
     Private Sub Ttracepp_TextChanged(sender As Object, e As EventArgs) Handles Ttracepp.TextChanged
         trace_pp = Val(Ttracepp.Text)
-        ' This stores the opposite parity of the typed value: "0" gives 1 and "1" gives 0. Load
-        ' reads the text without this flip.
-        trace_pp = trace_pp + 1
-        trace_pp = trace_pp Mod 2
         Exit Sub
     End Sub
 

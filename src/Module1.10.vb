@@ -60,7 +60,7 @@ Public Sub Div_array(in1() As Object, ByVal lin1 As Object, div1() As Object, By
     ' With the self-check on, an out-of-range divisor digit is printed and nothing is written
     ' back.
     If frontback_test = 1 Then
-        If div1(1) > pow Then
+        If div1(1) >= pow Then
             Print_array("Div_array Err" & Str(num) & " div1 ", div1, ldiv1)
             Exit Sub
         End If
@@ -73,6 +73,8 @@ Public Sub Div_array(in1() As Object, ByVal lin1 As Object, div1() As Object, By
         lrest = lin
         out1(1) = 0
         lrest1 = 1
+        quot(1) = 0
+        lquot = 1
         Exit Sub
 
     End If
@@ -123,7 +125,7 @@ Public Sub Div_array(in1() As Object, ByVal lin1 As Object, div1() As Object, By
     j = (k - Int(k)) * pow
 
 
-    out1(lpoint) = Int(k)
+    out1(lpoint) = Int(k + 0.001)
     If lpoint <> 1 Then
         out1(lpoint - 1) = Int(j)
 
@@ -143,7 +145,7 @@ Public Sub Div_array(in1() As Object, ByVal lin1 As Object, div1() As Object, By
 
             If pr1 = 1 Then Print_array("Div_array " & Str(num) & " rest ", rest, lrest + 1)
 
-            n = rest(lrest) * pow ^ (lrest - 1) + rest(lrest - 1) * pow ^ (lrest - 2)
+            n = rest(lrest) * pow ^ (lrest - 1) + Math.Sign(rest(lrest)) * rest(lrest - 1) * pow ^ (lrest - 2)
 
             l = n / m          ' length of result
             lpoint = lpoint - 1
@@ -164,16 +166,16 @@ Public Sub Div_array(in1() As Object, ByVal lin1 As Object, div1() As Object, By
 
 
             If g = 1 Then
-                out1(lpoint) = out1(lpoint) + Int(k)
-                ' The small offset stops values such as 3.9999 truncating one too low.
+                out1(lpoint) = out1(lpoint) + Int(k + 0.001)
+                ' The small offset stops values such as 3.9999 truncating one too low; a quotient
+                ' one too high is lowered after the loop, one too low would stay.
                 If lpoint > 1 Then out1(lpoint - 1) = Int(j + 0.001)
             Else
                 If lpoint > 1 Then
                     out1(lpoint - 1) = pow - Int(j)
-                    out1(lpoint) = out1(lpoint) - 1
 
                 End If
-                out1(lpoint) = out1(lpoint) - Int(k) - 1
+                out1(lpoint) = out1(lpoint) - Int(k - 0.001) - 1
 
             End If
 
@@ -185,8 +187,8 @@ Public Sub Div_array(in1() As Object, ByVal lin1 As Object, div1() As Object, By
 
     Call Sub_array([in], lin, p5, lp5, rest, lrest)
 
-    ' A negative remainder means the quotient is too large; lower it by one per pass, at most 30
-    ' times.
+    ' A negative remainder means the quotient is too large; lower it by one per pass until the
+    ' remainder is no longer negative, at most 30 times.
     If rest(lrest) < 0 Then
         i = 0
         Do
@@ -203,7 +205,7 @@ Public Sub Div_array(in1() As Object, ByVal lin1 As Object, div1() As Object, By
             i = i + 1
 
             If i = 4 Then pr1 = 1
-        Loop Until rest(lrest) > 0 Or i = 30
+        Loop Until rest(lrest) >= 0 Or i = 30
     End If
 
 

@@ -71,7 +71,7 @@ Partial Module Module1
             s1p = -1
         End If
         ' s1p ends at -1 when exactly one operand is negative, and it is applied to the top
-        ' element of both quot and rest on exit.
+        ' element of quot on exit; rest takes the sign of in1.
         If (bi < 0) Then
             b(j1) = 0 - b(j1)
             s1p = s1p * -1
@@ -88,7 +88,7 @@ Partial Module Module1
         ' With frontback_test on, a lowest divisor element above pow is rejected with ierr = 1
         ' before anything is written.
         If (frontback_test = 1) Then
-            If (div1(1) > pow) Then
+            If (div1(1) >= pow) Then
                 ierr = 1
                 Print_Int_array("Div_Int_array" & Str(j7) & " lp3 " & Str(lp3) & " div1 " & " ierr " & Str(ierr), div1, ldiv1)
                 Exit Sub
@@ -99,11 +99,13 @@ Partial Module Module1
         ' a copy of in1.
         If (lin1 < ldiv1) Then
             For j1 = 1 To lin1
-                rest(j1) = in1(j1)
+                rest(j1) = a(j1)
             Next j1
             lrest = lin1
             c(1) = 0
             p3 = 1
+            quot(1) = 0
+            lquot = 1
         Else
             j19 = 0
 
@@ -197,7 +199,7 @@ Partial Module Module1
         End If
 
         quot(lquot) = quot(lquot) * s1p
-        rest(lrest) = rest(lrest) * s1p
+        If (ai < 0) Then rest(lrest) = 0 - rest(lrest)
         If (sp = 1) Then Print_Int_array("Div_Int_array End " & Str(p3) & " out1 ", c, p3)
         If (sp = 1) Then Print_Int_array("Div_Int_array End " & Str(lrest) & " rest ", rest, lrest)
 
@@ -305,7 +307,7 @@ Partial Module Module1
     ''' <summary>
     ''' Divides in1 by the single value div1, giving the quotient in quot and the remainder in rest.
     ''' </summary>
-    Sub Div_C_Int_array(in1() As Long, lin1 As Integer, div1 As Long, quot() As Long, ByRef lquot As Integer, rest As Long)
+    Sub Div_C_Int_array(in1() As Long, lin1 As Integer, div1 As Long, quot() As Long, ByRef lquot As Integer, ByRef rest As Long)
         'in1 divided by div1 gives remainder rest and quotient quot
         'The radix point is ignored here and all values are integers.
         'Call with unbounded integer array to avoid Overflow (with 12 digit base 10^12):
@@ -318,8 +320,8 @@ Partial Module Module1
         Dim j1 As Integer
         Dim ntry As Object = 0
 
-        ' A negative top element is negated in the caller's own array, and debug printing is
-        ' switched on.
+        ' A negative top element is negated in the caller's own array until it is copied below,
+        ' and debug printing is switched on; the sign goes back on quot and rest.
         If (in1(lin1) < 0) Then
             sp = -1
             ip1 = 1
@@ -342,15 +344,17 @@ Partial Module Module1
         For j1 = 0 To lin1
             c(j1) = in1(j1)
         Next j1
+        If (s1p = 1) Then in1(lin1) = in1(lin1) * -1
         i = lin1
-        ' The quotient starts one element shorter than the dividend.
-        j = i - 1
+        ' The quotient starts as long as the dividend and is shortened below when its top element
+        ' would be 0.
+        j = i
         kp = j
         If (ip1 = 1) Then Print_Int_array("Div_C_Int_array Start " & Str(cp) & " p1 ", c, i)
 
         'in1(lin1)*(pow^(lin1-1)) + in1(lin1-1)*(pow^(lin1-2))) / div1 = quot, rest
         If (frontback_test = 1) Then
-            If (div1 > pow) Then
+            If (div1 >= pow) Then
                 'the remainder is given by in1 - quot * div1, this could overflow depending on the size of the variable.
                 Exit Sub
             End If
@@ -365,11 +369,12 @@ Partial Module Module1
         p2 = div1
         p3 = p1 / p2
 
-        ' These three early exits set rest only; quot and lquot are not written on these paths.
+        ' These three early exits write a one-element quotient, with sp = -1 for a negative in1.
         If (p3 = 0) Then
             d(1) = 0
             j = 1
             rest = 0
+            quot(1) = d(1) : lquot = j
             Exit Sub
         End If
 
@@ -377,7 +382,8 @@ Partial Module Module1
             'in1(lin1) * pow^(lin1-1) < div1, then quotient is zero and the remainder is in1
             d(1) = 0
             j = 1
-            rest = c(1)
+            rest = c(1) * sp
+            quot(1) = d(1) : lquot = j
             Exit Sub
         End If
 
@@ -385,32 +391,29 @@ Partial Module Module1
             d(1) = 1
             j = 1
             rest = 0
+            quot(1) = d(1) * sp : lquot = j
             Exit Sub
         End If
 
         p5 = p3 / (pow ^ (kp - 1))
 
 
-        If (p5 < 1) And (kp > 2) Then
+        If (p5 < 1) And (kp > 1) Then
             kp = kp - 1
-            p5 = p5 / (pow ^ (kp - 1))
+            j = kp
+            p5 = p3 / (pow ^ (kp - 1))
         End If
 
         ' The fractional part scaled by pow becomes the next lower element. For example, p5 = 3.25
         ' with pow = 10^12 puts 3 in d(kp) and 2.5*10^11 in d(kp-1).
         p1 = (p5 - Int(p5)) * pow 'next term
-        d(kp) = Int(p5)
+        d(kp) = Int(p5 + 0.001)
 
         If (kp = 1) Then
             GoTo 2
 
         End If
         d(kp - 1) = Int(p1)
-
-        ' End stops the whole application, not just this routine.
-        If (p3 > 1.0E+50) Then
-            End
-        End If
 
         cp = 0
         ' Each pass recomputes the remainder c - d*div1 and folds its estimate into the next lower
@@ -425,7 +428,7 @@ Partial Module Module1
             If (ip1 = 1) Then Print_Int_array("Div_C_Int_array " & Str(cp) & " p5 ", a, i5)
             Sub_Int_array(c, i, a, i5, b, lb, j5)
             If (ip1 = 1) Then Print_Int_array("Div_C_Int_array " & Str(cp) & " rest ", b, lb + 1)
-            p1 = (b(lb) * (pow ^ (lb - 1))) + b(lb - 1) * (pow ^ (lb - 2))
+            p1 = (b(lb) * (pow ^ (lb - 1))) + Math.Sign(b(lb)) * b(lb - 1) * (pow ^ (lb - 2))
             p2 = div1
             p3 = p1 / p2
             kp = kp - 1
@@ -442,7 +445,7 @@ Partial Module Module1
 
             p1 = (p5 - Int(p5)) * pow 'next term
             If (sp = 1) Then
-                d(kp) = d(kp) + Int(p5)
+                d(kp) = d(kp) + Int(p5 + 0.001)
 
                 If (kp > 1) Then
                     d(kp - 1) = Int(p1 + 0.001)
@@ -450,9 +453,8 @@ Partial Module Module1
             Else
                 If (kp > 1) Then
                     d(kp - 1) = pow - Int(p1)
-                    d(kp) = d(kp) - 1
                 End If
-                d(kp) = d(kp) - Int(p5) - 1
+                d(kp) = d(kp) - Int(p5 - 0.001) - 1
             End If
 
         Loop Until (Math.Abs(p3) < 1) Or (kp = 1)
@@ -461,8 +463,8 @@ Partial Module Module1
         Mul_C_Int_array(d, j, div1, a, i5)
         Sub_Int_array(c, i, a, i5, b, lb, j5)
 
-        ' An overshoot is undone one unit at a time, at most 30 times, and from the fourth try on
-        ' debug printing is turned on.
+        ' An overshoot is undone one unit at a time until the remainder is no longer negative, at
+        ' most 30 times, and from the fourth try on debug printing is turned on.
         If (b(lb) < 0) Then
             ntry = 0
             Do
@@ -476,7 +478,7 @@ Partial Module Module1
                 If (ntry = 4) Then
                     ip1 = 1
                 End If
-            Loop Until (b(lb) > 0) Or ntry = 30
+            Loop Until (b(lb) >= 0) Or ntry = 30
         End If
         rest = b(1)
 
@@ -506,6 +508,7 @@ Partial Module Module1
             quot(j1) = d(j1)
         Next j1
         lquot = j
+        If (s1p = 1) Then quot(lquot) = quot(lquot) * -1 : rest = rest * -1
 
     End Sub
 

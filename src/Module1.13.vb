@@ -57,7 +57,7 @@ Partial Module Module1
             Next
         End If
     End Function
-    Public Sub Geta_mod2_Array(xval As Object(), lxval As Object, aa As Object(), ByRef laa As Object, n As Object(), ln As Object, ierr As Object)
+    Public Sub Geta_mod2_Array(xval As Object(), lxval As Object, aa As Object(), ByRef laa As Object, n As Object(), ln As Object, ByRef ierr As Object)
 
         Dim c(ardim) As Object
         Dim x As Object
@@ -117,22 +117,22 @@ Partial Module Module1
         End If
 
 
-        ' ierr is written only when the final c lies above xval; otherwise it keeps the value
-        ' passed in.
+        ' ierr is set to 1 when the final c lies above xval; otherwise it keeps the value passed
+        ' in.
         If j > 0 Then
-            ierr = 0
+            ierr = 1
 
         End If
 
         aa(1) = k
         laa = 1
-        If aa(1) > pow Then
+        If aa(1) >= pow Then
             aa(2) = Int(k / pow)
             aa(1) = k - aa(2) * pow
             laa = 2
         End If
     End Sub
-    Public Sub Geta_mod2_Array_old(xval As Object(), lxval As Object, aa As Object(), ByRef laa As Object, n As Object(), ln As Object, ierr As Object)
+    Public Sub Geta_mod2_Array_old(xval As Object(), lxval As Object, aa As Object(), ByRef laa As Object, n As Object(), ln As Object, ByRef ierr As Object)
 
         Dim c(ardim) As Object
         Dim x, j, k As Object
@@ -172,12 +172,12 @@ Partial Module Module1
         Loop Until j >= 0
 
         If j > 0 Then
-            ierr = 0
+            ierr = 1
 
         End If
         aa(1) = k
         laa = 1
-        If aa(1) > pow Then
+        If aa(1) >= pow Then
             aa(2) = Int(k / pow)
             aa(1) = k - aa(2) * pow
             laa = 2
@@ -215,18 +215,19 @@ Partial Module Module1
             aa(1) = k : laa = 1
             xval1 = xval(1) Mod 2
             If method_reduce = 1 Then xval1 = xval(1)
-            ' There is no bound on k in this loop: it ends only when c equals xval, so a residue
-            ' that 2 never reaches modulo n keeps it running.
+            ' The loop ends when c equals xval, or with ierr = 1 once k passes iacalc + 1, so a
+            ' residue that 2 never reaches modulo n cannot keep it running.
             Do
 
                 k = k + 1
                 a = 0
                 For y = 1 To j
                     ' Doubling with carry in base pow. Example with pow = 1000: digits 600, 3
-                    ' (value 3600) become 200 with carry 1, then 7, giving 7200.
+                    ' (value 3600) become 200 with carry 1, then 7, giving 7200; a digit of 500
+                    ' becomes 0 with carry 1.
                     c(y) = a + c(y) * 2
                     a = 0
-                    If c(y) > pow Then
+                    If c(y) >= pow Then
                         c(y) = c(y) - pow
                         a = 1
                     End If
@@ -276,12 +277,15 @@ Partial Module Module1
                         y = y + 1
                     End If
                 End If
-            Loop Until e = 0
+            Loop Until e = 0 Or k > iacalc + 1
+            If e <> 0 Then
+                ierr = 1 : Exit Sub
+            End If
 
             ' Splits k into two base-pow digits. Example with pow = 1000 and k = 2500: aa(2) = 2
-            ' and aa(1) = 500. A k equal to pow stays a single digit.
+            ' and aa(1) = 500. A k equal to pow gives aa(2) = 1 and aa(1) = 0.
             aa(1) = k
-            If aa(1) > pow Then
+            If aa(1) >= pow Then
 
                 aa(2) = Int(k / pow)
                 aa(1) = k - aa(2) * pow
@@ -310,7 +314,7 @@ Partial Module Module1
                     For y = 1 To j
                         c(y) = a + c(y) * 2
                         a = 0
-                        If c(y) > pow Then
+                        If c(y) >= pow Then
                             c(y) = c(y) - pow
                             a = 1
                         End If
@@ -349,7 +353,7 @@ Partial Module Module1
                                 For y = 1 To j
                                     c(y) = a + c(y) * 2
                                     a = 0
-                                    If c(y) > pow Then
+                                    If c(y) >= pow Then
                                         c(y) = c(y) - pow
                                         a = 1
                                     End If
@@ -403,7 +407,7 @@ Partial Module Module1
                     ierr = 1 : Exit Sub
                 End If
                 aa(1) = k : laa = 1
-                If aa(1) > pow Then
+                If aa(1) >= pow Then
 
                     aa(2) = Int(k / pow)
                     aa(1) = k - aa(2) * pow

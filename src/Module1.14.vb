@@ -73,9 +73,8 @@ Partial Module Module1
                     a(iac2) = sum + (a(iac2) * 2)
                     'no carry over
                     sum = 0
-                    ' A limb is reduced only when it exceeds pow, so a limb may hold pow itself,
-                    ' and 2*pow plus a carry must still fit in a Long.
-                    If a(iac2) > pow Then
+                    ' A limb is reduced once it reaches pow, so every limb stays below pow.
+                    If a(iac2) >= pow Then
                         a(iac2) = a(iac2) - pow
                         'this if a(iac2)>2^pow
                         sum = 1
@@ -107,6 +106,7 @@ Partial Module Module1
                         End If
                         a(idm) = b(idm)
                     Next
+                    If ibit > 0 Then iabkdm = ibit
                 Else
                     'if a()<n() nothing is subtracted
                 End If
@@ -123,12 +123,17 @@ Partial Module Module1
                     End If
                     iac = 0
                 End If
-            Loop Until (iar = 0)
+            Loop Until (iar = 0 Or i > iacalc + 1)
+            ' Passing iacalc + 1 doublings counts as not found.
+            If iar <> 0 Then
+                ierr = 1
+                Exit Sub
+            End If
             'to convert the count to array elements
             aa(1) = i
             ' The count is split into two limbs. For example, with pow = 1000 and i = 2345, aa(2)
-            ' = 2 and aa(1) = 345; a count equal to pow stays in one limb.
-            If aa(1) > pow Then
+            ' = 2 and aa(1) = 345; a count equal to pow gives aa(2) = 1 and aa(1) = 0.
+            If aa(1) >= pow Then
                 aa(2) = Int(i / pow)
                 aa(1) = i - (aa(2) * pow)
                 laa = 2
@@ -168,7 +173,7 @@ Partial Module Module1
                         a(iac2) = sum + (a(iac2) * 2)
                         'no carry over
                         sum = 0
-                        If a(iac2) > pow Then
+                        If a(iac2) >= pow Then
                             a(iac2) = a(iac2) - pow
                             'this if a(iac2)>2^pow
                             sum = 1
@@ -217,7 +222,7 @@ Partial Module Module1
                                     a(iac2) = sum + (a(iac2) * 2)
                                     'no carry over
                                     sum = 0
-                                    If a(iac2) > pow Then
+                                    If a(iac2) >= pow Then
                                         a(iac2) = a(iac2) - pow
                                         'this if a(iac2)>2^pow
                                         sum = 1
@@ -272,7 +277,7 @@ Partial Module Module1
                 'to convert the count to array elements
                 aa(1) = i
                 laa = 1
-                If aa(1) > pow Then
+                If aa(1) >= pow Then
                     aa(2) = Int(i / pow)
                     aa(1) = i - (aa(2) * pow)
                     laa = 2
@@ -326,11 +331,12 @@ Partial Module Module1
             If iprt = 1 Then
                 Print_array("Geta_mod2_Int_Simple_array Start " & Str(iar2) & " n ", n, ln)
             End If
-            ' Each timed repeat restarts from 2 with i = 1, so every pass repeats the same search.
-            a(1) = 2
+            ' Each timed repeat restarts from 1 with i = 0, so every pass repeats the same search
+            ' and the first doubling, 2 itself, is compared too.
+            a(1) = 1
             ja = 1
             p2bit = (xval(1) Mod 2)
-            i = 1
+            i = 0
             Do
                 i = i + 1
                 sum = 0
@@ -339,7 +345,7 @@ Partial Module Module1
                     a(icdl) = sum + (a(icdl) * 2)
                     'no carry over
                     sum = 0
-                    If a(icdl) > pow Then
+                    If a(icdl) >= pow Then
                         a(icdl) = a(icdl) - pow
                         'this if a(icdl)>2^pow
                         sum = 1
@@ -391,7 +397,7 @@ Partial Module Module1
                                 a(icdl) = sum + (a(icdl) * 2)
                                 'no carry over
                                 sum = 0
-                                If a(icdl) > pow Then
+                                If a(icdl) >= pow Then
                                     a(icdl) = a(icdl) - pow
                                     'this if a(icdl)>2^pow
                                     sum = 1
@@ -436,13 +442,15 @@ Partial Module Module1
                     Array_Int_Asci(a, ja, aout, ierr)
                 End If
             Loop Until (iar = 0 Or i > iacalc + 1)
-            ' When iacalc + 1 passes go by without a match, aa, laa and ierr are left unchanged.
+            ' When iacalc + 1 passes go by without a match, aa and laa are left unchanged and ierr is
+            ' 1.
             If i > iacalc + 1 Then
+                ierr = 1
                 Exit Sub
             End If
             aa(1) = i
             laa = 1
-            If aa(1) > pow Then
+            If aa(1) >= pow Then
                 'to convert the count to array elements
                 aa(2) = Int(i / pow)
                 aa(1) = i - (aa(2) * pow)
@@ -502,15 +510,16 @@ Partial Module Module1
             t1 = x / 10000000000.0#
             str1 = Str(Int(t1))
             x = x - (Int(t1) * 10000000000.0#)
-            con3 = LTrim(Str(Int(x)))
+            con3 = Format(Int(x), "0000000000")
             str1 = str1 + con3
+            i2 = Len(str1)
             If iprt = 1 Then
 
             End If
         Else
             ' Str puts a leading space before a non-negative number, and that space is counted in
             ' i2.
-            str1 = Str(Int(x))
+            str1 = Str(Fix(x))
             i2 = Len(str1)
         End If
         If i2 < dp1 Then
@@ -518,12 +527,13 @@ Partial Module Module1
             str1 = Mid(ints, 1, dp1 - i2) + str1
         End If
         If dp2 > 0 Then
-            x = x - Int(x)
+            x = Abs(x - Fix(x))
             xl = 10 ^ (dp2)
             x = x * xl
-            ' Int truncates the scaled fraction. For example, 2.0625 with three decimals gives 62,
-            ' which is padded to "062".
-            con3 = Int(x)
+            ' Int truncates the scaled fraction, read to the 15 digits a Double holds so that 2.3
+            ' gives 30 and not 29. For example, 2.0625 with three decimals gives 62, which is
+            ' padded to "062".
+            con3 = Int(CDec(x))
             str2 = Len(con3)
             'pad the decimals with leading zeros
             If str2 < dp2 Then

@@ -88,7 +88,7 @@ Partial Module Module1
     ''' Divides div1 by div2, both given as text. out1 receives the quotient and out2 the remainder,
     ''' both as text.
     ''' </summary>
-    Sub Test1(div1, div2, ByRef out1, ByRef out2, ierr)
+    Sub Test1(div1, div2, ByRef out1, ByRef out2, ByRef ierr)
         Dim a(100), b(100), d1(100), d2(100) As Int64
         Dim out0
         out0 = 0
@@ -181,12 +181,14 @@ Partial Module Module1
             Print_Int_array("Div_Int_array" & Str(d1) & " lp3 " & Str(g1) & " div1 ", div1, ldiv1)
         End If
 
-        ' Only when frontback_test is 1: a lowest divisor limb above pow is rejected with ierr=1
-        ' and no division is done.
-        If ((frontback_test = 1) AndAlso (div1(1) > pow)) Then
+        ' Only when frontback_test is 1: a lowest divisor limb at or above pow is rejected with
+        ' ierr=1, the top limbs are put back and no division is done.
+        If ((frontback_test = 1) AndAlso (div1(1) >= pow)) Then
             ierr = 1
             Print_Int_array("Div_Int_array" & Str(d1) & " lp3 " & Str(g1) & " div1 " & " ierr " & Str(ierr),
                 div1, ldiv1)
+            in1(lin1) = dpin
+            div1(ldiv1) = dpdiv
             Exit Sub
         End If
 
@@ -256,6 +258,12 @@ aa2:
         If (Math.Abs(dqa) < 1) Or (g1 = 0) Then GoTo write_rest_quot
         GoTo start
 write_rest_quot:
+        ' An estimate that overshot leaves a negative remainder; the quotient is lowered by one
+        ' and the divisor added back until it is not.
+        Do While in11(lp1) < 0
+            Sub_Int_array(out1, lp0, ione, lone, out1, lp0, ierr)
+            Add_Int_array(in11, lp1, div1, ldiv1, in11, lp1)
+        Loop
         in1(lin1) = dpin
         div1(ldiv1) = dpdiv
         For ip = 0 To lp0
@@ -268,16 +276,17 @@ write_rest_quot:
         Next
         lrest = lp1
 
-        If (rest(lrest) < 0) Then ierr = 0
-        ' The combined sign is applied to the top limbs of both the quotient and the remainder.
+        If (rest(lrest) < 0) Then ierr = 1
+        ' The combined sign is applied to the top limb of the quotient, and the dividend's sign to
+        ' the remainder.
         quot(lquot) = quot(lquot) * sg1
-        rest(lrest) = rest(lrest) * sg1 'if div > 1 rest sign = in1 sign
+        If dpin < 0 Then rest(lrest) = -rest(lrest) 'if div > 1 rest sign = in1 sign
         If (out0 = 1) Then Print_Int_array("Div_Int_array End " & Str(lp0) & " out1 ", out1, lp0)
         If (out0 = 1) Then Print_Int_array("Div_Int_array End " & Str(lrest) & " rest ", rest, lrest)
     End Sub
 
     ''' <summary>
-    ''' Same algorithm as Div_Int_array_old4. Here the frontback_test exit leaves ierr at 0.
+    ''' Same algorithm as Div_Int_array_old4.
     ''' </summary>
     Sub Div_Int_array_old1(in1() As Int64, lin1 As Integer, div1() As Int64, ldiv1 As Integer, quot() As Int64, ByRef lquot As Integer, rest() As Int64, ByRef lrest As Integer, ByRef ierr As Integer)
         ' divides the large integer in_1 by the large integer div1, both entented in array format right to left
@@ -324,9 +333,12 @@ write_rest_quot:
             Print_Int_array("Div_Int_array" & Str(d1) & " lp3 " & Str(g1) & " div1 ", div1, ldiv1)
         End If
 
-        If ((frontback_test = 1) AndAlso (div1(1) > pow)) Then
+        If ((frontback_test = 1) AndAlso (div1(1) >= pow)) Then
+            ierr = 1
             Print_Int_array("Div_Int_array" & Str(d1) & " lp3 " & Str(g1) & " div1 ",
                 div1, ldiv1)
+            in1(lin1) = dpin
+            div1(ldiv1) = dpdiv
             Exit Sub
         End If
 
@@ -386,6 +398,10 @@ aa2:
         If (Math.Abs(dqa) < 1) Or (g1 = 0) Then GoTo write_rest_quot
         GoTo start
 write_rest_quot:
+        Do While in11(lp1) < 0
+            Sub_Int_array(out1, lp0, ione, lone, out1, lp0, ierr)
+            Add_Int_array(in11, lp1, div1, ldiv1, in11, lp1)
+        Loop
         in1(lin1) = dpin
         div1(ldiv1) = dpdiv
         For ip = 0 To lp0
@@ -399,7 +415,7 @@ write_rest_quot:
         lrest = lp1
 
         quot(lquot) = quot(lquot) * sg1
-        rest(lrest) = rest(lrest) * sg1 'if div > 1 rest sign = in1 sign
+        If dpin < 0 Then rest(lrest) = -rest(lrest) 'if div > 1 rest sign = in1 sign
         ' Prints the results when out0 is 1 or the signed top limb came out negative.
         If ((out0 = 1) Or (quot(lquot) < 0)) Then Print_Int_array("Div_Int_array End " & Str(lp0) & " out1 ", out1, lp0)
         If ((out0 = 1) Or (rest(lrest) < 0)) Then Print_Int_array("Div_Int_array End " & Str(lrest) & " rest ", rest, lrest)

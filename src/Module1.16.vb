@@ -55,7 +55,7 @@ Partial Module Module1
         If msg = 1 Then Print_Int_array("Div_Int_array Start " & Str(number) & " div1 ", div1, ldiv1)
         'frontback_test
         If frontback_test = 1 Then
-            If div1(1) > pow Then
+            If div1(1) >= pow Then
                 Print_Int_array("Div_Int_array Err" & Str(number) & " div1 ", div1, ldiv1)
                 Exit Sub
             End If
@@ -71,6 +71,8 @@ Partial Module Module1
             lrest = length1
             out1(1) = 0
             diff1 = 1
+            quot(1) = 0
+            lquot = 1
 
             Exit Sub
         End If
@@ -120,13 +122,14 @@ Partial Module Module1
 
 
         'put the number in out1(i)
-        out1(mult) = Int(apa4)
+        out1(mult) = Int(apa4 + 0.001)
         If mult <> 1 Then 'the last value
             out1(mult - 1) = Int(ifila)
             number = 0
             ' Each pass forms the remainder of the current quotient, estimates the correction from
             ' its two leading digits and adds it one digit lower. A negative remainder borrows:
-            ' the lower digit becomes pow minus the fraction and the upper digit drops by one.
+            ' the lower digit becomes pow minus the fraction and the upper digit drops by the
+            ' estimate plus the one borrowed.
             Do
                 number = number + 1
                 If msg = 1 Then Print_Int_array("Div_Int_array " & Str(number) & " out1", out1, diff1)
@@ -140,7 +143,7 @@ Partial Module Module1
                 'verify the new rest, that must be smaller than div1
                 'also compare the first digits of the rest
 
-                apa1 = rest(lrest) * Math.Pow(pow, lrest - 1) + rest(lrest - 1) * Math.Pow(pow, lrest - 2)
+                apa1 = rest(lrest) * Math.Pow(pow, lrest - 1) + Math.Sign(rest(lrest)) * rest(lrest - 1) * Math.Pow(pow, lrest - 2)
                 apa3 = apa1 / apa2  'the result of the division
                 mult = mult - 1
                 If apa3 < 0 Then
@@ -154,7 +157,7 @@ Partial Module Module1
                 ifila = (apa4 - Int(apa4)) * pow
 
                 If sign = 1 Then
-                    out1(mult) = out1(mult) + Int(apa4)
+                    out1(mult) = out1(mult) + Int(apa4 + 0.001)
                     If mult > 1 Then
                         ' The 0.001 keeps a Double such as 5.9999999, which stands for 6, from
                         ' truncating to 5.
@@ -163,9 +166,8 @@ Partial Module Module1
                 Else
                     If mult > 1 Then
                         out1(mult - 1) = pow - Int(ifila)
-                        out1(mult) = out1(mult) - 1
                     End If
-                    out1(mult) = out1(mult) - Int(apa4) - 1
+                    out1(mult) = out1(mult) - Int(apa4 - 0.001) - 1
                 End If
 
             Loop Until Math.Abs(apa3) < 1 Or mult = 1
@@ -179,7 +181,7 @@ Partial Module Module1
 
             itemp = 0
             ' While the remainder's top digit is negative, the quotient is lowered by one and the
-            ' remainder recomputed. Stops once that digit is positive or after 30 passes, and
+            ' remainder recomputed. Stops once that digit is not negative or after 30 passes, and
             ' message printing switches on from the fourth pass.
             Do
                 If msg = 1 Then Print_Int_array("Div_Int_array " & Str(diff1) & " out1 ", out1, diff1)
@@ -191,7 +193,7 @@ Partial Module Module1
                 If itemp = 4 Then
                     msg = 1
                 End If
-            Loop Until rest(lrest) > 0 Or itemp = 30
+            Loop Until rest(lrest) >= 0 Or itemp = 30
         End If
 
         'final print of out1 and rest with the appropriate number of digits

@@ -643,7 +643,7 @@ Partial Module Module1
                 Array_Int_Asci(long_n3, lx9, str32, jerr)
 
 
-                Add_Int_array(long_n2, lj3, long_n3, lx9, long_c, lj3)
+                Add_Int_array(long_n2, lx8, long_n3, lx9, long_c, lj3)
 
                 Array_Int_Asci(long_n3, lx9, str32, jerr)
 
@@ -651,7 +651,7 @@ Partial Module Module1
                 Array_Int_Asci(long_c, lj3, str29, jerr)
 
 
-                Sub_Int_array(long_n2, lj3, long_n3, lx9, long_n4, lx10, jerr)
+                Sub_Int_array(long_n2, lx8, long_n3, lx9, long_n4, lx10, jerr)
                 Array_Int_Asci(long_n4, lx10, str33, jerr)
 
                 Mul_Int_array(long_c, lj3, long_n4, lx10, long_nn, lxn)
@@ -841,10 +841,12 @@ Partial Module Module1
             MonitorForm.Monitor()
 
 
-            lsumtime = lsumtime + idelay
-            ' In Visual Basic, / divides as floating point, so this is the mean of idelay over
-            ' the runs so far. Example: 30 and 50 give 40.
+            lsumtime = lsumtime + etime * 1000
+            ' In Visual Basic, / divides as floating point, so this is the mean time in
+            ' milliseconds over the runs so far, shown in the last run's unit. Example: 30 and
+            ' 50 give 40.
             s5 = Str(lsumtime / iiloop)
+            If (etime >= ardim) Then s5 = Str(lsumtime / iiloop / 1000)
             ControlForm.TDtime.Text = s5
 
 

@@ -92,10 +92,14 @@ Partial Module Module1
             '  need to carry
         Next
         ' Only a positive final carry adds a group. With pow 1000, groups 999,1 plus 5 give 4,2.
-        ' Afterwards the sign is written on group K alone.
+        ' Zero top groups left by a subtraction are dropped, then the sign is written on group K
+        ' alone.
         If (kbase > 0) Then
             K = K + 1
         End If
+        Do While (K > 1) And (carray(K) = 0)
+            K = K - 1
+        Loop
         '   correct the sign
         carray(K) = Math.Abs(carray(K)) * cterm
         If (itrace = 1) Then
@@ -556,7 +560,7 @@ Partial Module Module1
         Loop
 
     End Sub
-    Public Function GCD(a1 As Object, b1 As Object, lc As Object, ierr As Object) As Object
+    Public Function GCD(a1 As Object, b1 As Object, ByRef lc As Object, ByRef ierr As Object) As Object
         Dim indic As Object = 1
         '
         '   test cases,  the gcd(m1(1)*m2(1), n1*n2) = gcd(m1(1), n1) gcd(m2(k), n2)

@@ -94,11 +94,11 @@ Partial Module Module1
             If trace1 = 1 Then Call Print_array("Modular_exp_array " & Str(lc) & " result ", result, lresult) '  1022-4 a
             If trace1 = 1 Then Call Print_array("Modular_exp_array " & Str(lc) & " expp3 ", xsave, ltemp) '  1022-11  expp1
 
-            ' This is a Do ... Loop Until, so the body runs at least once. Here the loop stops as
-            ' soon as element 1 reaches zero.
+            ' This is a Do ... Loop Until, so the body runs at least once. Here the loop stops
+            ' once the whole exponent, not only element 1, reaches zero.
             lc = lc + 1
 
-        Loop Until xsave(1) = 0 '  1023-20
+        Loop Until xsave(1) = 0 And ltemp = 1 '  1023-20
 
         If trace1 = 1 Then Call Print_array("Modular_exp_array " & Str(lc) & " result ", result, lresult)
         If trace1 = 1 Then Call Print_array("Modular_exp_array " & Str(lc) & " n ", n33, ln3)
@@ -195,7 +195,7 @@ Partial Module Module1
 
             lc = lc + 1
 
-        Loop Until (xsave(1) = 0) Or (ierr = 1)
+        Loop Until (xsave(1) = 0 And ltemp = 1) Or (ierr = 1)
 
         If trace1 = 1 Then Call Print_Int_array("Modular_exp_Int_array " & Str(lc) & " result ", result, lresult)
         If trace1 = 1 Then Call Print_Int_array("Modular_exp_Int_array " & Str(lc) & " n ", n33, ln3)
@@ -312,8 +312,7 @@ Partial Module Module1
 
         If ArrayOverflowTest = 1 Then Call Print_Int_array("Modular_2_exp_Int_array " & Str(lc) & " n ", n33, ln3)
 
-        ' End stops the whole application, not just this routine. An error at the final conversion
-        ' therefore terminates the program.
+        ' An error at the final conversion returns ierr = 1 to the caller.
         If ierr = 1 Then GoTo 100
 
         If result(lresult) < 0 Then
@@ -330,7 +329,7 @@ Partial Module Module1
         End If
 
         Exit Sub
-100:    ierr = 1 : End
+100:    ierr = 1
 200:
     End Sub
 
@@ -431,7 +430,7 @@ Partial Module Module1
             If trace1 = 1 Then Call Print_Int_array("Modular_10_exp_Int_array " & Str(lc) & " base ", temp322, lybase)
             lc = lc + 1
 
-        Loop Until (xsave(1) = 0 Or ierr = 1)
+        Loop Until ((xsave(1) = 0 And lxsave = 1) Or ierr = 1)
 
         If trace1 = 1 Then Call Print_Int_array("Modular_10_exp_Int_array " & Str(lc) & " result ", result, lresult)
         If trace1 = 1 Then Call Print_Int_array("Modular_10_exp_Int_array " & Str(lc) & " n ", n33, ln3)

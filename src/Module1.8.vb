@@ -114,11 +114,11 @@ Partial Module Module1
 
             If iprt = 1 Then Call Print_Int_Array(" Mod_Simple_Int_array   Mod3 ", mod3, lmod3)
 
-            ' A negative top group means the difference is negative, so the estimate was too high.
-            ' Only a high estimate is lowered; the remainder is not compared with n2.
-            If np(lnp) >= 0 Then Exit Do
+            ' A negative top group means the difference is negative, so the estimate was too high;
+            ' a difference that is still at least n2 means it was too low.
+            If np(lnp) = 0 Or (np(lnp) > 0 And Test_Int_array(np, lnp, n2, ln2) < 0) Then Exit Do
 
-            ikpow = ikpow - 1
+            If np(lnp) < 0 Then ikpow = ikpow - 1 Else ikpow = ikpow + 1
 
         Loop
 
@@ -134,7 +134,7 @@ Partial Module Module1
         Exit Sub
     End Sub
 
-    Sub Mod_C_Int_array(a1() As Long, dla1 As Integer, n2 As Long, mod3 As Long)
+    Sub Mod_C_Int_array(a1() As Long, dla1 As Integer, n2 As Long, ByRef mod3 As Long)
         '-------------------------------------------------------------------------------------------------------------------
         Dim a(ardim) As Long
         Dim iprt As Integer
@@ -455,9 +455,9 @@ Partial Module Module1
                 ' no decimal point is present
 
                 If dotpos = 0 Then
-                    ' Without a decimal point the result is "1" followed by Expoba zeros; the
-                    ' digit before E is not read.
-                    ain2 = "1"
+                    ' Without a decimal point the result is the digits before E followed by
+                    ' Expoba zeros.
+                    ain2 = Mid$(ain1, 1, eposi - 1)
                     For ijk1 = 1 To Expoba
                         ain2 = ain2 & "0"
                     Next ijk1
@@ -611,7 +611,7 @@ Partial Module Module1
 
         If am >= 1 Then
             ' Counts the digits of the integer part: 12345.6 gives Int(4.09 + 1) = 5.
-            power = Int(Math.Log(am * 1.0#) / Math.Log(10.0#) + 1.0#) ' OK
+            power = Int(Math.Log10(am * 1.0#) + 1.0#) ' OK
             lout1 = Int(power / digl + 1.0#)
         Else
             ' Values below 1, including zero, become a single 0 group with no sign.
@@ -761,7 +761,7 @@ fpend:
         End If
 
         If Antemp >= 1 Then
-            power = Int(Math.Log(Antemp) / Math.Log(10.0#) + 1) ' OK
+            power = Int(Math.Log10(Antemp) + 1) ' OK
             lin1 = Int(power / digl + 0.5)
         Else
             lin1 = 1

@@ -17,14 +17,14 @@ Partial Module Module1
         a = p1(lp1)
         b = p2(lp2)
 
-        ' The caller's top groups are negated in place here and put back after the loop; if p1 and
-        ' p2 are the same array, the second negation undoes the first.
+        ' The caller's top groups are made positive in place here from the saved values, so the
+        ' same array may be passed twice, and they are put back after the loop.
         If (a < 0) Then
-            p1(lp1) = -p1(lp1)
+            p1(lp1) = -a
             do_sign = -1
         End If
         If (b < 0) Then
-            p2(lp2) = -p2(lp2)
+            p2(lp2) = -b
             do_sign = do_sign * -1
         End If
         If (sf = 1) Then
@@ -111,11 +111,11 @@ Partial Module Module1
         b = in2(lin2)
 
         If (a < 0) Then
-            in1(lin1) = -in1(lin1)
+            in1(lin1) = -a
             do_sign = -1
         End If
         If (b < 0) Then
-            in2(lin2) = -in2(lin2)
+            in2(lin2) = -b
             do_sign = do_sign * -1
         End If
 
@@ -184,11 +184,11 @@ Partial Module Module1
         b = p2(lp2)
 
         If (a < 0) Then
-            p1(lp1) = -p1(lp1)
+            p1(lp1) = -a
             do_sign = -1
         End If
         If (b < 0) Then
-            p2(lp2) = -p2(lp2)
+            p2(lp2) = -b
             do_sign = do_sign * -1
         End If
         If (sf = 1) Then

@@ -315,12 +315,12 @@ Module Module2
                         lb = 0
                         If trace = 2 Or (nstr > iacalc - 3 And nstr < iacalc + 3) Then Array_Int_Asci(xnm1, jb, str_xn, ierr)
                         ' Limbs are doubled from the low end up, and lb carries 1 into the next
-                        ' limb when a doubled limb exceeds pow. A carry out of the top limb adds a
+                        ' limb when a doubled limb reaches pow. A carry out of the top limb adds a
                         ' new limb of value 1, so jb grows by at most one per step.
                         For i = 1 To jb
                             xnm1(i) = lb + xnm1(i) * 2
                             lb = 0
-                            If (xnm1(i) > pow) Then
+                            If (xnm1(i) >= pow) Then
                                 xnm1(i) = xnm1(i) - pow
                                 lb = 1
                             End If
@@ -405,7 +405,7 @@ L2:
         aa_pp1(1) = nstr
         laa_pp1 = 1
         ' The two-limb split (nstr = c(2) * pow + c(1)) feeds only the text in cb_Asci.
-        If nstr > pow Then
+        If nstr >= pow Then
             c(2) = Int(nstr / pow)
             c(1) = nstr - c(2) * pow
             ib = 2
@@ -490,7 +490,7 @@ L7WAIT:
         aa(1) = nstr
         laa = 1
         c_Asci = Str(nstr)
-        If aa(1) > pow Then
+        If aa(1) >= pow Then
             aa(2) = Int(nstr / pow)
             aa(1) = nstr - aa(2) * pow
             laa = 2
@@ -573,10 +573,11 @@ L7WAIT:
                     Else
                         jcnts = jcnts + 1
                         lb = 0
-                        ' While the residue has fewer limbs than xval it cannot equal xval, so
-                        ' several doublings are merged into one multiplication by 8^ndif. ndif is
-                        ' capped at 8 to stay inside the filled part of xnpower.
-                        ndif = lxval - lxn
+                        ' While the residue has at least two limbs fewer than xval, neither it nor
+                        ' the doublings skipped can equal xval, so several doublings are merged
+                        ' into one multiplication by 8^ndif. ndif is capped at 8 to stay inside
+                        ' the filled part of xnpower.
+                        ndif = lxval - lxn - 1
                         If ndif > 8 Then ndif = 8
                         If trace = 1 And lxn < 6 Then Array_Int_Asci(xnm1, lxn, xm1_Asci, ierr)
                         Select Case ndif
@@ -689,7 +690,7 @@ L1WAIT:
         If prn_endx = 2 Then aa(1) = aa_pp2(1)
         If prn_endx = 3 Then aa(1) = aa_pp3(1)
         If prn_endx = 4 Then aa(1) = aa_pp4(1)
-        If aa(1) > pow Then
+        If aa(1) >= pow Then
             jcnts = aa(1)
             aa(2) = Int(jcnts / pow)
             aa(1) = jcnts - aa(2) * pow
@@ -799,7 +800,7 @@ L1WAIT:
                             For i = 1 To jb
                                 xnm1(i) = lb + xnm1(i) * 2
                                 lb = 0
-                                If (xnm1(i) > pow) Then
+                                If (xnm1(i) >= pow) Then
                                     xnm1(i) = xnm1(i) - pow
                                     lb = 1
                                 End If
@@ -855,7 +856,7 @@ L0:
 L1:
             aa_pp1(1) = nstr
             laa_pp1 = 1
-            If nstr > pow Then
+            If nstr >= pow Then
                 c(2) = Int(nstr / pow)
                 c(1) = nstr - c(2) * pow
                 ib = 2
@@ -875,7 +876,11 @@ L382WAIT:
                 MonitorForm.Monitor()
             End If
             If ((prn_endx > 0) Or stopreq = 1) Then GoTo L383
-            GoTo L382WAIT
+            ' With no result and no stop, the wait also ends once every other worker has
+            ' finished its own scan.
+            For i1 = 2 To npreq
+                If state2(i1) <> 3 Then GoTo L382WAIT
+            Next i1
 L383:
             ' Handshake: finished (3) for all, then Cancel(1), then wait for all to reach 5 before
             ' reading the winner's aa_pp entry.
@@ -898,7 +903,7 @@ L4WAIT:
             If prn_endx = 4 Then nstr = aa_pp4(1)
             aa(1) = nstr
             c_Asci = Str(nstr)
-            If aa(1) > pow Then
+            If aa(1) >= pow Then
                 aa(2) = Int(nstr / pow)
                 aa(1) = nstr - aa(2) * pow
                 laa = 2
@@ -934,7 +939,7 @@ L4WAIT:
                             nnout(1) = CStr(nstr)
                             c(1) = nstr
                             ib = 1
-                            If nstr > pow Then
+                            If nstr >= pow Then
                                 c(2) = Int(nstr / pow)
                                 c(1) = nstr - c(2) * pow
                                 ib = 2
@@ -964,7 +969,7 @@ L4WAIT:
                             For i = 1 To jb
                                 xnm1(i) = lb + xnm1(i) * 2
                                 lb = 0
-                                If (xnm1(i) > pow) Then
+                                If (xnm1(i) >= pow) Then
                                     xnm1(i) = xnm1(i) - pow
                                     lb = 1
                                 End If
@@ -1005,7 +1010,7 @@ L10WAIT:
             If prn_endx = 3 Then nstr = aa_pp3(1)
             If prn_endx = 4 Then nstr = aa_pp4(1)
             aa(1) = nstr
-            If aa(1) > pow Then
+            If aa(1) >= pow Then
                 nstr = aa(1)
                 aa(2) = Int(nstr / pow)
                 aa(1) = nstr - aa(2) * pow
@@ -1139,7 +1144,7 @@ L312:
         If prn_end(2) = 2 Then aa(1) = aa_pp2(1)
         If prn_end(3) = 3 Then aa(1) = aa_pp3(1)
         If prn_end(4) = 4 Then aa(1) = aa_pp4(1)
-        If aa(1) > pow Then
+        If aa(1) >= pow Then
             jcnt = aa(1)
             aa(2) = Int(jcnt / pow)
             aa(1) = jcnt - aa(2) * pow
@@ -1173,9 +1178,10 @@ L312:
         xnm1(1) = 2
         lxn = 1
         Dim abyxnpwr As Integer = xval_pp(1) Mod 2
-        ' The first exponent tested in each cycle is astr(2) itself. From the second cycle on,
-        ' astr(2) moves forward by totalsize to skip the other workers' slices. The module value
-        ' is changed in place, so it always shows this worker's current cycle start.
+        ' The first exponent tested in each cycle is astr(2) + 1, as for worker 1, so the slices
+        ' meet without a gap or an overlap. From the second cycle on, astr(2) moves forward by
+        ' totalsize to skip the other workers' slices. The module value is changed in place, so
+        ' it always shows this worker's current cycle start.
         Dim xnp_start As Long = astr(2)
 
         d(2) = 0
@@ -1199,7 +1205,7 @@ L312:
                             stnew = astr(2) + totalsize
                             astr(2) = stnew
                         End If
-                        xnp_start = astr(2)
+                        xnp_start = astr(2) + 1
                         nnout(2) = Str(xnp_start)
                         d(1) = xnp_start
                         lc = 1
@@ -1221,7 +1227,7 @@ L312:
                         For j = 1 To lxn
                             xnm1(j) = lb + xnm1(j) * 2
                             lb = 0
-                            If (xnm1(j) > pow) Then
+                            If (xnm1(j) >= pow) Then
                                 xnm1(j) = xnm1(j) - pow
                                 lb = 1
                             End If
@@ -1330,7 +1336,7 @@ L1:
                             stnew = astr(3) + totalsize
                             astr(3) = stnew
                         End If
-                        xnp_start = astr(3)
+                        xnp_start = astr(3) + 1
                         nnout(3) = CStr(xnp_start)
                         xn(1) = xnp_start
                         lc = 1
@@ -1347,7 +1353,7 @@ L1:
                         For j = 1 To lxn
                             xnm1(j) = lb + xnm1(j) * 2
                             lb = 0
-                            If (xnm1(j) > pow) Then
+                            If (xnm1(j) >= pow) Then
                                 xnm1(j) = xnm1(j) - pow
                                 lb = 1
                             End If
@@ -1437,7 +1443,7 @@ L1:
                             stnew = astr(4) + totalsize
                             astr(4) = stnew
                         End If
-                        xnp_start = astr(4)
+                        xnp_start = astr(4) + 1
                         c(1) = xnp_start
                         nnout(4) = CStr(xnp_start)
                         Modular_2_exp_Int_array(c, lc, n_pp, ln_pp, xnm1, lxn, emod, ierr)
@@ -1458,7 +1464,7 @@ L1:
                         For i = 1 To lxn
                             xnm1(i) = lb + xnm1(i) * 2
                             lb = 0
-                            If (xnm1(i) > pow) Then
+                            If (xnm1(i) >= pow) Then
                                 xnm1(i) = xnm1(i) - pow
                                 lb = 1
                             End If
@@ -1688,7 +1694,7 @@ L1:
                     nnout(1) = Str(aa(1))
                 End If
                 If laa = 2 Then
-                    nnout(1) = Str(aa(1) * pow + aa(2))
+                    nnout(1) = Str(aa(2) * pow + aa(1))
                 End If
 
                 If N_upd0 > 0 Then MonitorForm.Monitor()
@@ -1713,7 +1719,7 @@ L1:
                         For i = 1 To jxn
                             xmn(i) = lb + xmn(i) * 2
                             lb = 0
-                            If (xmn(i) > pow) Then
+                            If (xmn(i) >= pow) Then
 
                                 xmn(i) = xmn(i) - pow
                                 lb = 1
@@ -1760,12 +1766,15 @@ L1:
 
                             Array_Int_Asci(xmn, jxn, sdif, ierr)
                         End If
-                        If (e = 0 Or stopreq = 1) Then GoTo L0
+                        If e = 0 Then GoTo L0
+                        If stopreq = 1 Then GoTo L1
                     End If  ' xm1 = xval
                     If prn_endx > 0 Then GoTo L1
                 Loop While nstr < nstart
             Next jcnt
         Next it
+        ' Running out of cycles claims no result.
+        GoTo L1
 
 L0:
         For i1 = 1 To np
@@ -1777,7 +1786,7 @@ L0:
             laa_pp1 = 1
         End If
         If laa = 2 Then
-            aa_pp1(1) = aa(1) * pow + aa(2)
+            aa_pp1(1) = aa(2) * pow + aa(1)
             laa_pp1 = 2
         End If
 
@@ -1786,7 +1795,7 @@ L1:
             nnout(1) = Str(aa(1))
         End If
         If laa = 2 Then
-            nnout(1) = Str(aa(1) * pow + aa(2))
+            nnout(1) = Str(aa(2) * pow + aa(1))
         End If
         ' Worker 1 marks itself finished (state2 = 3) and waits for all np workers before taking
         ' the winner's aa_pp entry by prn_endx.
@@ -1821,7 +1830,7 @@ L2WAIT:
             laa = laa_pp4
             Array_Int_Asci(aa_pp1, laa_pp4, cs_asf, ierr)
         End If
-        If (aa(1) > pow) Then
+        If (aa(1) >= pow) Then
 
             nstr = aa(1)
             aa(2) = Int(nstr / pow)
@@ -1890,7 +1899,7 @@ L2WAIT:
                         For i = 1 To jxn
                             xm(i) = lb + xm(i) * 2
                             lb = 0
-                            If (xm(i) > pow) Then
+                            If (xm(i) >= pow) Then
                                 xm(i) = xm(i) - pow
                                 lb = 1
                             End If
@@ -1996,7 +2005,7 @@ L21:
                         For i = 1 To jabs
                             xm(i) = lb + xm(i) * 2
                             lb = 0
-                            If (xm(i) > pow) Then
+                            If (xm(i) >= pow) Then
                                 xm(i) = xm(i) - pow
                                 lb = 1
                             End If
@@ -2048,10 +2057,10 @@ L31:
         If xnpstr > iacalc + 10 Then 'lattice spread too far in x vals
             Exit Sub
         End If
-        aa_pp3(1) = xnpstr
+        aa_pp3(1) = xnpstr Mod pow
         laa_pp3 = 1
-        aa_pp3(2) = xnpstr
-        laa_pp3 = 2
+        aa_pp3(2) = xnpstr \ pow
+        If aa_pp3(2) > 0 Then laa_pp3 = 2
     End Sub
 
 End Module

@@ -63,12 +63,12 @@ Public Class MonitorForm
         state2(2) = 0
         Do
 
-            ' state1 is cleared before the pass starts. A start signal set during the pass is
+            ' state1 is cleared from 1 to 0 in one step before the pass starts, so a cancel (4)
+            ' set at the same moment is never overwritten. A start signal set during the pass is
             ' therefore kept and runs one more pass. A cancel (4) set during the pass is seen by
             ' the Until test once the pass ends.
-            If state1(2) = 1 Then
+            If Threading.Interlocked.CompareExchange(state1(2), 0, 1) = 1 Then
                 state2(2) = 2
-                state1(2) = 0
                 ' test whether np change
                 If np <> npl(2) Then
                     ' Records the np this slot last ran with.
@@ -97,9 +97,8 @@ Public Class MonitorForm
         state2(3) = 0
         Do
 
-            If state1(3) = 1 Then
+            If Threading.Interlocked.CompareExchange(state1(3), 0, 1) = 1 Then
                 state2(3) = 2
-                state1(3) = 0
                 ' test whether np change
                 If np <> npl(3) Then
                     npl(3) = np
@@ -125,9 +124,8 @@ Public Class MonitorForm
         state2(4) = 0
         Do
 
-            If state1(4) = 1 Then
+            If Threading.Interlocked.CompareExchange(state1(4), 0, 1) = 1 Then
                 state2(4) = 2
-                state1(4) = 0
                 ' test whether np change
                 If np <> npl(4) Then
                     npl(4) = np
@@ -171,12 +169,14 @@ Public Class MonitorForm
         Dim trace As Integer = 1
         Bload(3) = Val(TBload3.Text)
         Maintenance()
+        TBasize3.Text = Str(asize(3))
     End Sub
 
     Private Sub TBload4_TextChanged(sender As Object, e As EventArgs) Handles TBload4.TextChanged
         Dim trace As Integer = 1
         Bload(4) = Val(TBload4.Text)
         Maintenance()
+        TBasize4.Text = Str(asize(4))
     End Sub
 
     Private Sub TBasize1_TextChanged(sender As Object, e As EventArgs) Handles TBasize1.TextChanged
