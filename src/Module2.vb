@@ -397,7 +397,7 @@ L1:
             stopreq = 1
             prn_end(1) = nstr
             prn_endx = 1
-        ElseIf nstr = iacalc Then
+        ElseIf nstr >= iacalc Then
             stopreq = 1
         End If
 L2:
