@@ -112,7 +112,8 @@ Public Class ArithmeticTests
                  Dim rest As Long
                  For Each c In {({"54686776823", "7", "7812396689", "0"}), ({"42", "9", "4", "6"}), ({"-59", "2", "-29", "-1"}),
                                 ({"65393751616200722463", "673", "97167535833879231", "0"}),
-                                ({"84076279025040174175668254", "8", "10509534878130021771958531", "6"})}
+                                ({"84076279025040174175668254", "8", "10509534878130021771958531", "6"}), ({"5", "9", "0", "5"}), ({"9", "9", "1", "0"}),
+                                ({"123456789012345678901234567890123456789012345678901234567890", "7", "17636684144620811271604938270017636684144620811271604938270", "0"})}
                      Dim a = Limbs(c(0), la)
                      Div_C_Int_array(a, la, CLng(c(1)), q, lq, rest)
                      Assert.Equal(c(2) & "/" & c(3), AsText(q, lq) & "/" & rest)
@@ -130,6 +131,8 @@ Public Class ArithmeticTests
                  qo(1) = 77
                  Div_array(ObjectLimbs("547553094491591", lo), lo, ObjectLimbs("145813454801779129655", lbo), lbo, qo, lqo, ro, lro)
                  Assert.Equal("0", AsText(qo, lqo))
+                 Div_array(ObjectLimbs("70374139293779816", lo), lo, ObjectLimbs("4", lbo), lbo, qo, lqo, ro, lro)
+                 Assert.Equal("17593534823444954/0", AsText(qo, lqo) & "/" & AsText(ro, lro))
              End Sub)
     End Sub
 
