@@ -42,11 +42,11 @@ Public Class ControlForm
     End Sub
 
     Private Sub ControlForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim ia1(100) As Long
-        Dim ia2(100) As Long
-        Dim ic(100) As Long
-        Dim id(100) As Long
-        Dim ix(100) As Long
+        Dim ia1(ardim) As Long
+        Dim ia2(ardim) As Long
+        Dim ic(ardim) As Long
+        Dim id(ardim) As Long
+        Dim ix(ardim) As Long
         Tpm1.Text = 3347831
         Tpm2.Text = 3674609
         Tpm1.Text = "33478079"

@@ -32,11 +32,11 @@ Public Sub Div_array(in1() As Object, ByVal lin1 As Object, div1() As Object, By
     Dim n As Object
 
 
-    Dim p5(100) As Object
-    Dim out1(100) As Object
+    Dim p5(ardim) As Object
+    Dim out1(ardim) As Object
     ' Work copies hold indices 0 to 100, so a dividend longer than 100 digits raises an index
     ' error.
-    Dim [in](100) As Object
+    Dim [in](ardim) As Object
 
     Dim ind As Object
 

@@ -36,12 +36,12 @@ Partial Module Module1
         Dim length1 As Integer
         'the length of the quotient
         Dim diff1 As Integer
-        ReDim out1(100)
-        ReDim p5(100)
+        ReDim out1(ardim)
+        ReDim p5(ardim)
 
         'make a copy of in1 to be the rest of division and 
         'length of in1 to be the possible length of the rest
-        Dim in1_copy(100) As Long
+        Dim in1_copy(ardim) As Long
         For k = 0 To lin1
             in1_copy(k) = in1(k)
         Next k

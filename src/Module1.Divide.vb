@@ -19,10 +19,10 @@ Partial Module Module1
         'Call with unbounded integer array to avoid Overflow (with 12 digit base 10^12):
 
         'base 1000000000000 with Int_array
-        Dim c(100) As Long
-        Dim d(100) As Long
-        Dim a(100) As Long, b(100) As Long
-        Dim e(100) As Long, f(100) As Long
+        Dim c(ardim) As Long
+        Dim d(ardim) As Long
+        Dim a(ardim) As Long, b(ardim) As Long
+        Dim e(ardim) As Long, f(ardim) As Long
         Dim n1 As Integer
         Dim j1 As Integer
         Dim p3 As Integer
@@ -216,7 +216,7 @@ Partial Module Module1
         'This integer version differs from the general Int_array version because it multiplies, divides, and adds single digits.
         'Using an unbounded integer array to avoid overflow: base pow
         Dim rem2, j1 As Integer, p1, p2 As Object
-        Dim rest As Object = 0, quot(100) As Object
+        Dim rest As Object = 0, quot(ardim) As Object
         If sp = 1 Then Print_array("Div_2_array Start " & Str(j1) & " in1 ", in1, lin1)
 
         If (lin1 = 1) Then
@@ -269,7 +269,7 @@ Partial Module Module1
         Dim j1 As Integer
         Dim p1 As Object
         Dim rest As Object = 0
-        Dim quot(100) As Long
+        Dim quot(ardim) As Long
         If sp = 1 Then Print_Int_array("Div_2_Int_array Start " & Str(j1) & " in1 ", in1, lin1)
 
         If (lin1 = 1) Then
@@ -336,10 +336,10 @@ Partial Module Module1
         lone = 1
 
         'base 1000000000000 with Int_array
-        Dim c(100) As Long
-        Dim d(100) As Long
-        Dim a(100) As Long
-        Dim b(100) As Long
+        Dim c(ardim) As Long
+        Dim d(ardim) As Long
+        Dim a(ardim) As Long
+        Dim b(ardim) As Long
 
         For j1 = 0 To lin1
             c(j1) = in1(j1)

@@ -7,14 +7,14 @@ Partial Module Module1
     ''' </summary>
     Public Sub GCD_array(a1(), la1, b1(), lb1, res(), ByRef lres, ByRef lc, ByRef ierr)
         ' Work arrays hold indices 0 to 100, so la1 and lb1 must not exceed 100 blocks.
-        Dim Works(100)
+        Dim Works(ardim)
         Dim aw
-        Dim Workb(100)
+        Dim Workb(ardim)
         Dim bw
-        Dim Workres(100)
-        Dim bwork(100)
-        Dim bworka(100)
-        Dim worka(100)
+        Dim Workres(ardim)
+        Dim bwork(ardim)
+        Dim bworka(ardim)
+        Dim worka(ardim)
         Dim awork
         Dim numa As Integer, numb As Integer
 
@@ -176,14 +176,14 @@ Partial Module Module1
                  res() As Int64, ByRef lres As Integer, ByRef lc As Integer, ByRef ierr As Integer)
 
         ' Capacity rule as above: at most 100 blocks per operand.
-        Dim Works(100) As Int64
+        Dim Works(ardim) As Int64
         Dim aw
-        Dim Workb(100) As Int64
+        Dim Workb(ardim) As Int64
         Dim bw
-        Dim Workres(100) As Int64
-        Dim bwork(100) As Int64
-        Dim bworka(100) As Int64
-        Dim worka(100) As Int64
+        Dim Workres(ardim) As Int64
+        Dim bwork(ardim) As Int64
+        Dim bworka(ardim) As Int64
+        Dim worka(ardim) As Int64
         Dim awork
         Dim numa As Integer, numb As Integer
 

@@ -1,15 +1,15 @@
 Partial Module Module1
     Public Sub GCD_array_Tests(ByVal a1() As Object, ByVal la1 As Object, ByVal b1() As Object, ByVal lb1 As Object, ByVal res() As Object, ByRef lres As Object, ByRef lc As Object, ByRef ierr As Object)
-        Dim a(100) As Object
+        Dim a(ardim) As Object
         Dim b As Object
-        Dim c(100) As Object
+        Dim c(ardim) As Object
         Dim d As Object
-        Dim e(100) As Object
+        Dim e(ardim) As Object
         Dim f As Object
-        Dim g(100) As Object
+        Dim g(ardim) As Object
         Dim h As Object
-        Dim i(100) As Object
-        Dim j(100) As Object
+        Dim i(ardim) As Object
+        Dim j(ardim) As Object
         Dim k As Object
         Dim l As Object
         Dim m As Object
@@ -135,16 +135,16 @@ ETRY:
         Next
     End Sub
     Public Sub GCD_Int_array_Tests(ByVal a1() As Long, ByVal la1 As Integer, ByVal b1() As Long, ByVal lb1 As Integer, ByVal res() As Long, ByRef lres As Integer, ByRef lc As Integer, ByRef ierr As Integer)
-        Dim a(100) As Long
-        Dim b(100) As Long
-        Dim c(100) As Long
-        Dim d(100) As Long
+        Dim a(ardim) As Long
+        Dim b(ardim) As Long
+        Dim c(ardim) As Long
+        Dim d(ardim) As Long
         Dim e As Object
         Dim f As Object
         Dim g As Object
         Dim h As Object
-        Dim i(100) As Long
-        Dim j(100) As Long
+        Dim i(ardim) As Long
+        Dim j(ardim) As Long
         Dim k As Object
         Dim l As Object
         Dim m As Object

@@ -7,7 +7,7 @@ Partial Module Module1
         Dim ichange As Integer
 
         Dim sng_Array(10) As Single
-        Dim lng_Array(100) As Long
+        Dim lng_Array(ardim) As Long
 
         Dim iswilson As Integer
         Dim jflag As Integer
@@ -27,34 +27,34 @@ Partial Module Module1
         Dim str16, str17, str18, str19, str20 As String
         Dim str21, str29, str30, str31, str32, str33 As String
 
-        Dim long_p0(100), long_p1(100), long_p2(100) As Long
-        Dim long_pm1(100) As Long
-        Dim long_pm12(100) As Long
+        Dim long_p0(ardim), long_p1(ardim), long_p2(ardim) As Long
+        Dim long_pm1(ardim) As Long
+        Dim long_pm12(ardim) As Long
 
-        Dim long_n(100), long_nn(100) As Long
+        Dim long_n(ardim), long_nn(ardim) As Long
 
-        Dim long_sq(100), long_rest(100) As Long
-        Dim long_x(100), long_y(100), long_z(100), long_w(100) As Long
+        Dim long_sq(ardim), long_rest(ardim) As Long
+        Dim long_x(ardim), long_y(ardim), long_z(ardim), long_w(ardim) As Long
 
-        Dim long_n2(100), long_n3(100), long_n4(100) As Long
-        Dim long_xh(100) As Long
-        Dim long_xd(100) As Long
+        Dim long_n2(ardim), long_n3(ardim), long_n4(ardim) As Long
+        Dim long_xh(ardim) As Long
+        Dim long_xd(ardim) As Long
 
-        Dim long_amax(100) As Long
+        Dim long_amax(ardim) As Long
 
-        Dim long_xcalc(100) As Long
+        Dim long_xcalc(ardim) As Long
 
-        Dim long_temp(100), long_template(100) As Long
+        Dim long_temp(ardim), long_template(ardim) As Long
 
-        Dim long_a1(100), long_a2(100) As Long
+        Dim long_a1(ardim), long_a2(ardim) As Long
 
-        Dim long_c(100) As Long
-        Dim long_d(100) As Long
-        Dim long_e(100), long_g(100) As Long
-        Dim long_0(100) As Long
+        Dim long_c(ardim) As Long
+        Dim long_d(ardim) As Long
+        Dim long_e(ardim), long_g(ardim) As Long
+        Dim long_0(ardim) As Long
 
-        Dim long_p0a(100) As Long
-        Dim long_p2a(100) As Long
+        Dim long_p0a(ardim) As Long
+        Dim long_p2a(ardim) As Long
 
         Dim l0, lj1, lj2a, lj1p, lj3, lj4, lj5, lj12 As Integer
         Dim nx0, nxh, nxd, lz6, lz7, lx8, lx9, lx10 As Integer

@@ -10,7 +10,7 @@ Partial Module Module1
         Dim i, j As Object
         Dim k As Integer
         Dim temp, carry, offset As Long
-        Dim tmp_array(100) As Object
+        Dim tmp_array(ardim) As Object
         Dim a, b As Object
         Dim sf As Integer = 0
         Dim do_sign As Integer = +1
@@ -103,7 +103,7 @@ Partial Module Module1
         Dim sign As Integer
         Dim i, j, k As Integer
         Dim temp, carry, offset As Long
-        Dim tmp_array(100) As Long
+        Dim tmp_array(ardim) As Long
         Dim a, b As Long
         Dim sf As Integer = 0
         Dim do_sign As Integer = +1
@@ -176,7 +176,7 @@ Partial Module Module1
         Dim sign As Integer
         Dim i, j, k As Integer
         Dim temp, carry, offset As Long
-        Dim tmp_array(100) As Long
+        Dim tmp_array(ardim) As Long
         Dim a, b As Object
         Dim sf As Integer = 0
         Dim do_sign As Integer = +1
@@ -255,7 +255,7 @@ Partial Module Module1
         Dim sign As Integer
         Dim i, j As Integer
         Dim temp, carry, offset As Long
-        Dim tmp_array(100) As Long
+        Dim tmp_array(ardim) As Long
         Dim a, b As Long
         Dim sf As Integer = 0
         Dim do_sign As Integer = +1
@@ -330,7 +330,7 @@ Partial Module Module1
     Sub Mul_2_array(p1() As Object, ByVal lp1 As Object, p2() As Object, ByRef lp2 As Object)
         'copes p1() with p1 * 2 -> p2()
         Dim i, j, carry, offset, temp, sign, sf As Object
-        Dim tmp(100) As Object
+        Dim tmp(ardim) As Object
 
         sf = 0
         j = lp1
@@ -369,7 +369,7 @@ Partial Module Module1
         'copes p1() with p1 * 2 -> p2()
         Dim i As Integer
         Dim j, carry, offset, temp, sign, sf As Object
-        Dim tmp(100) As Long
+        Dim tmp(ardim) As Long
 
         sf = 0
         j = lp1

@@ -89,7 +89,7 @@ Partial Module Module1
     ''' both as text.
     ''' </summary>
     Sub Test1(div1, div2, ByRef out1, ByRef out2, ByRef ierr)
-        Dim a(100), b(100), d1(100), d2(100) As Int64
+        Dim a(ardim), b(ardim), d1(ardim), d2(ardim) As Int64
         Dim out0
         out0 = 0
 
@@ -138,7 +138,7 @@ Partial Module Module1
     Sub Div_Int_array_old4(in1() As Int64, lin1 As Integer, div1() As Int64, ldiv1 As Integer, quot() As Int64, ByRef lquot As Integer, rest() As Int64, ByRef lrest As Integer, ByRef ierr As Integer)
         ' divides the large integer in_1 by the large integer div1, both entented in array format right to left
         ' overflow occurs around in out1(54+)
-        Dim out1(100), in11(100), prod(100) As Int64, lprod As Integer
+        Dim out1(ardim), in11(ardim), prod(ardim) As Int64, lprod As Integer
         Dim out0 As Integer
         out0 = 0 : ierr = 0
         Dim d1, d2, d3, lp1, lp0, g1, ld, lm As Integer
@@ -291,7 +291,7 @@ write_rest_quot:
     Sub Div_Int_array_old1(in1() As Int64, lin1 As Integer, div1() As Int64, ldiv1 As Integer, quot() As Int64, ByRef lquot As Integer, rest() As Int64, ByRef lrest As Integer, ByRef ierr As Integer)
         ' divides the large integer in_1 by the large integer div1, both entented in array format right to left
         ' overflow occurs around in out1(54+)
-        Dim out1(100), in11(100), prod(100) As Int64, lprod As Integer
+        Dim out1(ardim), in11(ardim), prod(ardim) As Int64, lprod As Integer
         Dim out0 As Integer
         out0 = 0 : ierr = 0
         Dim d1, d2, d3, lp1, lp0, g1, ld, lm As Integer

@@ -16,12 +16,12 @@ Module Module2
     ''' both.
     ''' </summary>
     Public nnin(4) As Integer, nnout(4) As String, state1(4) As Integer, state2(4) As Integer, npl(4) As Integer
-    Public aa_pp1(100) As Long, aa_pp2(100) As Long, aa_pp3(100) As Long, aa_pp4(100) As Long
+    Public aa_pp1(ardim) As Long, aa_pp2(ardim) As Long, aa_pp3(ardim) As Long, aa_pp4(ardim) As Long
     ''' <summary>
     ''' prn_endx is the number of the worker whose match supplies the result; 0 means none yet.
     ''' Several workers poll it to stop early.
     ''' </summary>
-    Public n_pp(100) As Long, xval_pp(100) As Long, prn_endx As Long, N_upd As Integer,
+    Public n_pp(ardim) As Long, xval_pp(ardim) As Long, prn_endx As Long, N_upd As Integer,
         upd_p1 As Integer, N_upd0 As Integer
     Public loopcnt As Long, aa_pp As Long, totalsize As Long, CaTarget As Integer, OpTarget As Integer
     ''' <summary>
@@ -207,7 +207,7 @@ Module Module2
         '     xn(i) = xn(i-1)*xval(2) + xval(1)
         ' works up by factors of pow to finf the multiplicative order
         Dim e As Integer, ib As Integer, i As Integer, jb As Integer, ilast As Integer
-        Dim xnm1(100) As Long, b(100) As Long, c(100) As Long
+        Dim xnm1(ardim) As Long, b(ardim) As Long, c(ardim) As Long
         Dim trace As Integer
         trace = 0
         If trace_pp = 1 Then trace = 1
@@ -514,7 +514,7 @@ L7WAIT:
         ' works up by factors of pow to finf the multiplicative order
         Dim lxn As Integer, lc As Integer, ndif As Integer
         Dim e As Integer, emod As Integer, i As Integer, iatgt As Integer, lb As Integer
-        Dim xnm1(100) As Long, b(100) As Long, c(100) As Long
+        Dim xnm1(ardim) As Long, b(ardim) As Long, c(ardim) As Long
         Dim trace As Integer, it As Integer, i1m2 As Integer
         Dim xm1_Asci As String, sdif As String
         trace = 0
@@ -704,7 +704,7 @@ L1WAIT:
         '     xn(i) = xn(i-1)*xval(2) + xval(1)
         ' works up by factors of pow to finf the multiplicative order
         Dim e As Integer, emod As Integer, ib As Integer, i As Integer, jb As Integer, iatgt As Integer
-        Dim xnm1(100) As Long, b(100) As Long, c(100) As Long
+        Dim xnm1(ardim) As Long, b(ardim) As Long, c(ardim) As Long
         Dim trace As Integer
         trace = 0
         If trace_pp = 1 Then trace = 1
@@ -1031,7 +1031,7 @@ L10WAIT:
         '     xn(i) = xn(i-1)*xval(2) + xval(1)
         ' works up by factors of pow to finf the multiplicative order
         Dim lc As Integer, lenb As Integer
-        Dim xm1_mod10(100) As Long, cnb(100) As Long, enb(100) As Long
+        Dim xm1_mod10(ardim) As Long, cnb(ardim) As Long, enb(ardim) As Long
         Dim jxn As Integer, e As Integer, i As Integer
         Dim trace As Integer, it As Integer, i1m2 As Integer
         Dim xm1_Asci As String, sdif As String, c_Asci As String
@@ -1164,7 +1164,7 @@ L312:
 
         Dim lxn As Integer
         Dim e As Integer, emod As Integer, j As Integer, iatgt As Integer, lb As Integer, lc As Integer
-        Dim xnm1(100) As Long, b(100) As Long, d(100) As Long
+        Dim xnm1(ardim) As Long, b(ardim) As Long, d(ardim) As Long
         Dim trace As Integer, ierr As Integer
         Dim xm1_Asci As String, xnm1_Asci As String, lc_Asci As String, cb_Asci As String
         trace = 0
@@ -1304,7 +1304,7 @@ L1:
         Dim j As Integer, lxn As Integer
         Dim lb As Integer, ierr As Integer, iatgt As Integer
         Dim e As Integer, emod As Integer
-        Dim xnm1(100) As Long, xn(100) As Long, diff(100) As Long
+        Dim xnm1(ardim) As Long, xn(ardim) As Long, diff(ardim) As Long
         Dim xnstart As Long, lc As Integer, i As Long, jcnt As Long, it As Long, stnew As Long
 
         Dim trace As Integer
@@ -1410,7 +1410,7 @@ L1:
     ''' </summary>
     Public Sub Geta_mod2_PP_4()
         Dim e As Integer, emod As Integer, i As Integer, lb As Integer, iatgt As Integer, lxn As Integer, lc As Integer
-        Dim xnm1(100) As Long, b(100) As Long, c(100) As Long
+        Dim xnm1(ardim) As Long, b(ardim) As Long, c(ardim) As Long
         Dim trace As Integer, ierr As Integer
         Dim xv20Asci As String, xm1Asci As String
         trace = 0
@@ -1526,7 +1526,7 @@ L1:
                        lxn As Integer, ByRef ierr As Integer, ByRef trace As Integer)
         Dim i As Integer
         Dim dstr As String, dstr1 As String
-        Dim a(100) As Long
+        Dim a(ardim) As Long
         Dim lb As Integer
         Dim e As Object = 0
         dstr = "" : dstr1 = ""
@@ -1623,7 +1623,7 @@ L1:
         '     xn(i) = xn(i-1)*xval(2) + xval(1)
         ' works up by factors of pow to finf the multiplicative order
         Dim e As Integer, emod As Integer, i As Integer
-        Dim xmn(100) As Long, b(100) As Long, c(100) As Long
+        Dim xmn(ardim) As Long, b(ardim) As Long, c(ardim) As Long
         Dim trace As Integer, it As Integer, jcnt As Integer
         Dim lb As Integer, lc As Integer, laa_new As Integer
         Dim xm1_Asci As String, n_Asci As String
@@ -1850,7 +1850,7 @@ L2WAIT:
         '     xn(i) = xn(i-1)*xval(2) + xval(1)
         ' works up by factors of pow to finf the multiplicative order
         Dim e As Integer, emod As Integer, i As Integer
-        Dim xm(100) As Long, aa(100) As Long, b(100) As Long, c(100) As Long
+        Dim xm(ardim) As Long, aa(ardim) As Long, b(ardim) As Long, c(ardim) As Long
         Dim trace As Integer
         Dim ierr As Integer, lb As Integer, lc As Integer, lsa As Integer, ilb As Integer
         Dim xm1_Asci As String
@@ -1962,7 +1962,7 @@ L21:
         '     xn(i) = xn(i-1)*xval(2) + xval(1)
         ' works up by factors of pow to finf the multiplicative order
         Dim e As Integer, emod As Integer, i As Integer
-        Dim xm(100) As Long, b(100) As Long, c(100) As Long
+        Dim xm(ardim) As Long, b(ardim) As Long, c(ardim) As Long
         Dim trace As Integer
         Dim ierr As Integer, lb As Integer, jx As Integer, jabs As Integer
         Dim cs_asf As String, xm1_Asci As String
