@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Module state is shared between worker 1 on the calling thread and workers 2 to 4 on
-''' BackgroundWorker threads, with no parameters passed between them. Arrays sized (4) are indexed
+''' BackgroundWorker threads, with no parameters passed between them. Arrays sized (npmax) are indexed
 ''' by worker number 1 to 4. Multi-word numbers live in arrays of up to 100 limbs, lowest limb at
 ''' index 1, with limb base pow.
 ''' </summary>
@@ -15,7 +15,7 @@ Module Module2
     ''' it reports (0 not started, 2 active, 3 finished, 5 ended). The older variants use state1 for
     ''' both.
     ''' </summary>
-    Public nnin(4) As Integer, nnout(4) As String, state1(4) As Integer, state2(4) As Integer, npl(4) As Integer
+    Public nnin(npmax) As Integer, nnout(npmax) As String, state1(npmax) As Integer, state2(npmax) As Integer, npl(npmax) As Integer
     Public aa_pp1(ardim) As Long, aa_pp2(ardim) As Long, aa_pp3(ardim) As Long, aa_pp4(ardim) As Long
     ''' <summary>
     ''' prn_endx is the number of the worker whose match supplies the result; 0 means none yet.
@@ -28,15 +28,14 @@ Module Module2
     ''' astr(k) and asize(k) are the start and size of worker k's slice of exponents. prn_end(k) is
     ''' the exponent worker k matched, or 0 if it matched none.
     ''' </summary>
-    Public xnstr(4) As Long, astr(4) As Long, asize(4) As Long, xnpower(10) As Long, pr_end(4) As Long, prn_end(4) As Long
-    Public str_a(4) As String, totalload As Integer, Bload(4) As Long
+    Public xnstr(npmax) As Long, astr(npmax) As Long, asize(npmax) As Long, xnpower(10) As Long, pr_end(npmax) As Long, prn_end(npmax) As Long
+    Public str_a(npmax) As String, totalload As Integer, Bload(npmax) As Long
     ''' <summary>
     ''' cnt2_max bounds the number of cycles each worker runs before it gives up.
     ''' </summary>
     Const npmax As Integer = 4, cnt2_max As Integer = 10000, ppp As Integer = 1
     ''' <summary>
-    ''' These codes are stored in state1 and state2. The code compares against the literals 1 to 5
-    ''' rather than these names.
+    ''' These codes are stored in state1 and state2.
     ''' </summary>
     Public Const StartSt As Integer = 1
     Public Const ActiveSt As Integer = 2
@@ -240,7 +239,7 @@ Module Module2
         e = 0
         prn_end(1) = 0
         updcycle = 0
-        For i1 = 1 To 4
+        For i1 = 1 To npmax
             pr_end(i1) = 0
             prn_end(i1) = 0
             nnout(i1) = ""
@@ -258,10 +257,10 @@ Module Module2
         ' Every active worker starts with state1 = 1 and state2 = 0. Worker 1 then marks itself
         ' active (state2 = 2) and clears its own request.
         For i1 = 1 To np
-            state1(i1) = 1
+            state1(i1) = StartSt
             state2(i1) = 0
         Next i1
-        state2(1) = 2
+        state2(1) = ActiveSt
         state1(1) = 0
 
         MonitorForm.TBstate11.Text = Str(state1(1))
@@ -423,12 +422,12 @@ L3WAIT:
         Next i
         ' Handshake: mark worker 1 finished (3), then wait until each worker reports 3 (finished)
         ' or 5 (ended).
-        state2(1) = 3
+        state2(1) = FinishedSt
         MonitorForm.Monitor()
         For i = 1 To npreq
 L5WAIT:
             Application.DoEvents()
-            If Not (state2(i) = 3 Or state2(i) = 5) Then GoTo L5WAIT
+            If Not (state2(i) = FinishedSt Or state2(i) = Endst) Then GoTo L5WAIT
         Next i
         ' iatgt stays 0 in this routine, so Cancel(1) always runs. It sets state1 = 4 (cancel) for
         ' all np workers when np > 1, resets np to 1 and marks worker 1 ended.
@@ -437,10 +436,10 @@ L5WAIT:
         Else
             If npreq > 1 Then
                 For i = 2 To npreq
-                    state1(i) = 4
+                    state1(i) = CancelSt
                 Next i
             End If
-            state2(1) = 5
+            state2(1) = Endst
         End If
         MonitorForm.Tnp.Text = 1
         ' Results are read only after every worker reaches state2 = 5, so none can still be
@@ -448,7 +447,7 @@ L5WAIT:
         For i = 1 To npreq
 L7WAIT:
             Application.DoEvents()
-            If state2(i) <> 5 Then GoTo L7WAIT
+            If state2(i) <> Endst Then GoTo L7WAIT
         Next i
         nstr = 0
         ymin = 0
@@ -545,10 +544,10 @@ L7WAIT:
         astr(3) = astr(2) + asize(2)
         astr(4) = astr(3) + asize(3)
         For i1 = 1 To np
-            state1(i1) = 1
+            state1(i1) = StartSt
             state2(i1) = 0
         Next i1
-        state1(1) = 2
+        state1(1) = ActiveSt
         nstart = Int(asize(1) / N_upd)
         MonitorForm.TBstate11.Text = Str(state1(1))
         xnm1(1) = 2
@@ -675,17 +674,17 @@ L0:
             aa_pp1(1) = jcnts
             laa_pp1 = 1
         End If
-        state1(1) = 3
+        state1(1) = FinishedSt
 
         ' Waits for every worker to set state1 = 3 before taking the result of the worker named by
         ' prn_endx.
         For i1 = 1 To np
 L1WAIT:
             Application.DoEvents()
-            If state1(i1) <> 3 Then GoTo L1WAIT
+            If state1(i1) <> FinishedSt Then GoTo L1WAIT
         Next i1
 
-        state1(1) = 5
+        state1(1) = Endst
         If prn_endx = 1 Then aa(1) = aa_pp1(1)
         If prn_endx = 2 Then aa(1) = aa_pp2(1)
         If prn_endx = 3 Then aa(1) = aa_pp3(1)
@@ -743,12 +742,12 @@ L1WAIT:
         astr(3) = astr(2) + asize(2)
         astr(4) = astr(3) + asize(3)
         For i1 = 1 To np
-            state1(i1) = 1
+            state1(i1) = StartSt
             state2(i1) = 0
         Next i1
 
         If stoptest = 0 Then
-            state2(1) = 2
+            state2(1) = ActiveSt
             state1(1) = 0
             MonitorForm.TBstate11.Text = Str(state1(1))
 
@@ -879,23 +878,23 @@ L382WAIT:
             ' With no result and no stop, the wait also ends once every other worker has
             ' finished its own scan.
             For i1 = 2 To npreq
-                If state2(i1) <> 3 Then GoTo L382WAIT
+                If state2(i1) <> FinishedSt Then GoTo L382WAIT
             Next i1
 L383:
             ' Handshake: finished (3) for all, then Cancel(1), then wait for all to reach 5 before
             ' reading the winner's aa_pp entry.
-            state2(1) = 3
+            state2(1) = FinishedSt
             For i1 = 1 To npreq
 L2WAIT:
                 Application.DoEvents()
-                If state2(i1) <> 3 Then GoTo L2WAIT
+                If state2(i1) <> FinishedSt Then GoTo L2WAIT
             Next i1
             Cancel(1)
             MonitorForm.Tnp.Text = 1
             For i1 = 1 To npreq
 L4WAIT:
                 Application.DoEvents()
-                If state2(i1) <> 5 Then GoTo L4WAIT
+                If state2(i1) <> Endst Then GoTo L4WAIT
             Next i1
             If prn_endx = 1 Then nstr = aa_pp1(1)
             If prn_endx = 2 Then nstr = aa_pp2(1)
@@ -912,7 +911,7 @@ L4WAIT:
             MonitorForm.Monitor()
             ierr = stopreq
         Else
-            state2(1) = 2
+            state2(1) = ActiveSt
             state1(1) = 0
 
             MonitorForm.TBstate11.Text = Str(state1(1))
@@ -999,11 +998,11 @@ L377:
 L381:
             nnout(1) = CStr(nstr)
 
-            state2(1) = 3
+            state2(1) = FinishedSt
             For i1 = 1 To np
 L10WAIT:
                 Application.DoEvents()
-                If state2(i1) <> 3 Then GoTo L10WAIT
+                If state2(i1) <> FinishedSt Then GoTo L10WAIT
             Next i1
             If prn_endx = 1 Then nstr = aa_pp1(1)
             If prn_endx = 2 Then nstr = aa_pp2(1)
@@ -1064,10 +1063,10 @@ L10WAIT:
         astr(3) = astr(2) + asize(2)
         astr(4) = astr(3) + asize(3)
         For i1 = 1 To np
-            state1(i1) = 1
+            state1(i1) = StartSt
             state2(i1) = 0
         Next i1
-        state1(1) = 2
+        state1(1) = ActiveSt
 
         nstart = Int(asize(1) / N_upd)
         MonitorForm.TBstate11.Text = Str(state1(1))
@@ -1133,13 +1132,13 @@ L500:
 L501:
         nnout(1) = CStr(jcnt)
         ' Worker 1 marks itself finished (state1 = 3) and waits for all np workers to do the same.
-        state1(1) = 3
+        state1(1) = FinishedSt
         For i = 1 To np
 L312:
             Application.DoEvents()
-            If state1(i) <> 3 Then GoTo L312
+            If state1(i) <> FinishedSt Then GoTo L312
         Next i
-        state1(1) = 5
+        state1(1) = Endst
         If prn_end(1) = 1 Then aa(1) = aa_pp1(1)
         If prn_end(2) = 2 Then aa(1) = aa_pp2(1)
         If prn_end(3) = 3 Then aa(1) = aa_pp3(1)
@@ -1584,23 +1583,23 @@ L1:
                 Application.DoEvents()
                 Select Case i
                     Case 1
-                        state1(i) = 4
+                        state1(i) = CancelSt
 
                     Case 2
-                        state1(i) = 4
+                        state1(i) = CancelSt
 
                     Case 3
-                        state1(i) = 4
+                        state1(i) = CancelSt
 
                     Case 4
-                        state1(i) = 4
+                        state1(i) = CancelSt
 
                 End Select
 
             Next i
         End If
         np = npreq
-        state2(1) = 5
+        state2(1) = Endst
         state1(1) = 0
 
     End Sub
@@ -1670,11 +1669,11 @@ L1:
         str_a(4) = Str(astr(4))
         Dim zfork = astr(4)
         For i1 = 1 To np
-            state1(i1) = 1
+            state1(i1) = StartSt
             state2(i1) = 0
 
         Next i1
-        state2(1) = 2
+        state2(1) = ActiveSt
         state1(1) = 0
         MonitorForm.TBstate11.Text = Str(state1(1))
         nstart = Int(asize(1) / N_upd)
@@ -1799,11 +1798,11 @@ L1:
         End If
         ' Worker 1 marks itself finished (state2 = 3) and waits for all np workers before taking
         ' the winner's aa_pp entry by prn_endx.
-        state2(1) = 3
+        state2(1) = FinishedSt
         For i = 1 To np
 L2WAIT:
             Application.DoEvents()
-            If state2(i) <> 3 Then GoTo L2WAIT
+            If state2(i) <> FinishedSt Then GoTo L2WAIT
         Next i
 
         If prn_endx = 1 Then

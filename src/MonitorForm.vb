@@ -1,21 +1,5 @@
 Public Class MonitorForm
-    ''' <summary>
-    ''' Slots are indexed 1 to 4 in the state arrays.
-    ''' </summary>
-    Const npmax = 4
-
     Public trace As Integer
-    ''' <summary>
-    ''' These are the handshake values for state1 and state2. Setting state1 to 1 starts a pass and
-    ''' 4 ends the worker loop. The worker reports 2 in state2 while computing, 3 when done and 5
-    ''' after leaving.
-    ''' </summary>
-    Public Const StartSt = 1 ' from busy
-    Public Const ActiveSt = 2 ' from control or lock
-    Public Const FinishedSt = 3 ' from finolock
-    Public Const CancelSt = 4 '  from main 
-    Public Const Endst = 5 '  from finished 
-
 
     Private Sub MonitorButton_Click(sender As Object, e As EventArgs) Handles MonitorButton.Click
         Monitor()
@@ -67,8 +51,8 @@ Public Class MonitorForm
             ' set at the same moment is never overwritten. A start signal set during the pass is
             ' therefore kept and runs one more pass. A cancel (4) set during the pass is seen by
             ' the Until test once the pass ends.
-            If Threading.Interlocked.CompareExchange(state1(2), 0, 1) = 1 Then
-                state2(2) = 2
+            If Threading.Interlocked.CompareExchange(state1(2), 0, StartSt) = StartSt Then
+                state2(2) = ActiveSt
                 ' test whether np change
                 If np <> npl(2) Then
                     ' Records the np this slot last ran with.
@@ -76,14 +60,14 @@ Public Class MonitorForm
                 End If
                 Geta_mod2_PP_2()
 
-                state2(2) = 3
+                state2(2) = FinishedSt
             Else
                 ' Sleeps 1 ms between polls instead of spinning while idle.
                 Threading.Thread.Sleep(1)
             End If
-        Loop Until state1(2) = 4
+        Loop Until state1(2) = CancelSt
         ' Reports the end (5) and clears the cancel request from state1.
-        state2(2) = 5
+        state2(2) = Endst
         state1(2) = 0
     End Sub
 
@@ -97,20 +81,20 @@ Public Class MonitorForm
         state2(3) = 0
         Do
 
-            If Threading.Interlocked.CompareExchange(state1(3), 0, 1) = 1 Then
-                state2(3) = 2
+            If Threading.Interlocked.CompareExchange(state1(3), 0, StartSt) = StartSt Then
+                state2(3) = ActiveSt
                 ' test whether np change
                 If np <> npl(3) Then
                     npl(3) = np
                 End If
                 Geta_mod2_PP_3()
 
-                state2(3) = 3
+                state2(3) = FinishedSt
             Else
                 Threading.Thread.Sleep(1)
             End If
-        Loop Until state1(3) = 4
-        state2(3) = 5
+        Loop Until state1(3) = CancelSt
+        state2(3) = Endst
         state1(3) = 0
     End Sub
 
@@ -124,20 +108,20 @@ Public Class MonitorForm
         state2(4) = 0
         Do
 
-            If Threading.Interlocked.CompareExchange(state1(4), 0, 1) = 1 Then
-                state2(4) = 2
+            If Threading.Interlocked.CompareExchange(state1(4), 0, StartSt) = StartSt Then
+                state2(4) = ActiveSt
                 ' test whether np change
                 If np <> npl(4) Then
                     npl(4) = np
                 End If
                 Geta_mod2_PP_4()
 
-                state2(4) = 3
+                state2(4) = FinishedSt
             Else
                 Threading.Thread.Sleep(1)
             End If
-        Loop Until state1(4) = 4
-        state2(4) = 5
+        Loop Until state1(4) = CancelSt
+        state2(4) = Endst
         state1(4) = 0
 
     End Sub
