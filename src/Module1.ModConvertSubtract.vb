@@ -11,11 +11,11 @@ Partial Module Module1
 
         iprt = 0
 
-        If iprt = 1 Then Call Print_Int_Array("Mod_Int_array a", a1, la1)
+        If iprt = 1 Then Call Print_Int_array("Mod_Int_array a", a1, la1)
 
         ' reset the division
 
-        If iprt = 1 Then Call Print_Int_Array("Mod_Int_array n", n2, ln2)
+        If iprt = 1 Then Call Print_Int_array("Mod_Int_array n", n2, ln2)
 
         Dim ldq As Object
         ldq = 0
@@ -25,13 +25,13 @@ Partial Module Module1
 
             ' problem
 
-            Call Print_Int_Array("Mod_Int_array a", a1, la1)
+            Call Print_Int_array("Mod_Int_array a", a1, la1)
 
-            Call Print_Int_Array("Mod_Int_array n", n2, ln2)
+            Call Print_Int_array("Mod_Int_array n", n2, ln2)
 
-            Call Print_Int_Array("Mod_Int_array p5", a, ldq)
+            Call Print_Int_array("Mod_Int_array p5", a, ldq)
 
-            Call Print_Int_Array("Mod_Int_array Mod", mod3, lmod3)
+            Call Print_Int_array("Mod_Int_array Mod", mod3, lmod3)
 
             ' On a negative remainder the same division is run a second time with ierr set to 1,
             ' and the result is checked again.
@@ -43,13 +43,13 @@ Partial Module Module1
 
                 ' problem
 
-                Call Print_Int_Array("Mod_Int_array a", a1, la1)
+                Call Print_Int_array("Mod_Int_array a", a1, la1)
 
-                Call Print_Int_Array("Mod_Int_array n", n2, ln2)
+                Call Print_Int_array("Mod_Int_array n", n2, ln2)
 
-                Call Print_Int_Array("Mod_Int_array p5", a, ldq)
+                Call Print_Int_array("Mod_Int_array p5", a, ldq)
 
-                Call Print_Int_Array("Mod_Int_array Mod", mod3, lmod3)
+                Call Print_Int_array("Mod_Int_array Mod", mod3, lmod3)
 
                 ierr = 1
 
@@ -78,11 +78,11 @@ Partial Module Module1
         '-------------------------------------------------------------------------------------------------------------------
         iprt = 0
 
-        If iprt = 1 Then Call Print_Int_Array("Mod_Simple_Int_array Start  p1 ", p1, lp1)
+        If iprt = 1 Then Call Print_Int_array("Mod_Simple_Int_array Start  p1 ", p1, lp1)
 
         ' reset the division
 
-        If iprt = 1 Then Call Print_Int_Array("Mod_Simple_Int_array Start  n2 ", n2, ln2)
+        If iprt = 1 Then Call Print_Int_array("Mod_Simple_Int_array Start  n2 ", n2, ln2)
 
 
         If lp1 = 1 Then
@@ -112,7 +112,7 @@ Partial Module Module1
 
             Call Sub_Int_array(p1, lp1, kpow2, lkpow2, np, lnp, ierr)
 
-            If iprt = 1 Then Call Print_Int_Array(" Mod_Simple_Int_array   Mod3 ", mod3, lmod3)
+            If iprt = 1 Then Call Print_Int_array(" Mod_Simple_Int_array   Mod3 ", mod3, lmod3)
 
             ' A negative top group means the difference is negative, so the estimate was too high;
             ' a difference that is still at least n2 means it was too low.
@@ -143,7 +143,7 @@ Partial Module Module1
 
         iprt = 0
 
-        If iprt = 1 Then Call Print_Int_Array("Mod_array a", a1, dla1)
+        If iprt = 1 Then Call Print_Int_array("Mod_array a", a1, dla1)
 
         ' reset the division
 
@@ -502,7 +502,7 @@ Partial Module Module1
 
 
         If a(1) > pow Then
-            Call Print_Int_Array("Asci_array Error " + ain + " out ", a, mp1)
+            Call Print_Int_array("Asci_array Error " + ain + " out ", a, mp1)
 
             ierr = 1
 
@@ -528,7 +528,7 @@ Partial Module Module1
 
         iprt = 0
 
-        If iprt = 1 Then Call Print_Int_Array("Convert_Int_Array_FP", in1, lin1)
+        If iprt = 1 Then Call Print_Int_array("Convert_Int_Array_FP", in1, lin1)
 
         For i = 1 To lin1
             in2(i) = in1(i)
@@ -565,7 +565,7 @@ Partial Module Module1
         Next i
 
         lin1 = ii
-        If iprt = 1 Then Call Print_Int_Array("Convert_Int_Array_FP", in1, lin1)
+        If iprt = 1 Then Call Print_Int_array("Convert_Int_Array_FP", in1, lin1)
 
     End Sub
 
@@ -662,7 +662,7 @@ Partial Module Module1
 
 fpend:
 
-        If lin = 1 Then Call Print_Int_Array("Convert_FP_Int_Array tempin " + Str(am) + " out1 ", out1, lout1)
+        If lin = 1 Then Call Print_Int_array("Convert_FP_Int_Array tempin " + Str(am) + " out1 ", out1, lout1)
 
 
     End Sub
@@ -845,13 +845,13 @@ fpend:
         j = lp2
         p4(j) = p2(j) * (-1)
         '-------------------------------------------------------------------------------------------------------------------
-        If iprt = 1 Then Call Print_Int_Array("Sub_array p1", p1, lp1)
-        If iprt = 1 Then Call Print_Int_Array("Sub_array p2", p2, lp2)
-        If iprt = 1 Then Call Print_Int_Array("Sub_array p5", p4, j)
+        If iprt = 1 Then Call Print_Int_array("Sub_array p1", p1, lp1)
+        If iprt = 1 Then Call Print_Int_array("Sub_array p2", p2, lp2)
+        If iprt = 1 Then Call Print_Int_array("Sub_array p5", p4, j)
         Call Add_Int_array(p1, lp1, p4, j, p3, lp3)
-        If iprt = 1 Then Call Print_Int_Array("Sub_array p1", p1, lp1)
-        If iprt = 1 Then Call Print_Int_Array("Sub_array p2", p2, lp2)
-        If iprt = 1 Then Call Print_Int_Array("Sub_array p3", p3, lp3)
+        If iprt = 1 Then Call Print_Int_array("Sub_array p1", p1, lp1)
+        If iprt = 1 Then Call Print_Int_array("Sub_array p2", p2, lp2)
+        If iprt = 1 Then Call Print_Int_array("Sub_array p3", p3, lp3)
         '-------------------------------------------------------------------------------------------------------------------
 
         Exit Sub
