@@ -316,7 +316,7 @@ Partial Module Module1
             ControlForm.Trest.Text = str7
 
             sq2 = CLng(Math.Sqrt(long_sq(2) * pow + long_sq(1)))
-            sq2 = CLng(Math.Sqrt(CDbl(sq2)))
+            sq2 = CLng(Math.Sqrt(sq2))
 
 
             s1 = s1 + "   sqr(n) " + str6

@@ -151,7 +151,7 @@ Partial Module Module1
         End If
         sdig = "0000000000000"
         a3 = ""
-        sdiv = CStr(0)
+        sdiv = "0"
         ninside = 0
 
         For ii As Object = lp3 To 1 Step -1
@@ -211,7 +211,7 @@ Partial Module Module1
         End If
         sdig = "0000000000000"
         a3 = ""
-        sdiv = CStr(0)
+        sdiv = "0"
         ninside = 0
         For ii As Integer = lp3 To 1 Step -1
             If (p(ii) <> 0 Or ninside = 1) Then

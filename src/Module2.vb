@@ -533,7 +533,7 @@ L7WAIT:
         prn_endx = 0
         For i1 = 1 To npmax
             pr_end(i1) = 0
-            nnout(i1) = CStr(0)
+            nnout(i1) = "0"
         Next i1
         If trace = 1 Then Array_Int_Asci(xval_pp, lxval_pp, sdif, ierr)
         If trace = 1 Then Print_Int_array("Geta_mod2_PP Start " & Str(emod) & " xval ", xval, lxval)
@@ -1052,7 +1052,7 @@ L10WAIT:
         For i1 = 1 To npmax
             pr_end(i1) = 0
             prn_end(i1) = 0
-            nnout(i1) = CStr(0)
+            nnout(i1) = "0"
         Next i1
         If trace = 1 Then Array_Int_Asci(xval_pp, lxval_pp, sdif, ierr)
         If trace = 1 Then Print_Int_array("Geta_mod10_PP Start " & Str(e) & " xval ", xval, lxval)
