@@ -169,7 +169,6 @@ Public Class ControlForm
         Do
             i = i + 1
             a1 = a1 * 2
-            Dim l_a1 As Long = a1
         Loop Until a1 = a1 + 1
 
         TestFPpower = a1
@@ -221,10 +220,6 @@ L0:
     End Sub
 
     Private Sub Tloopcnt_TextChanged(sender As Object, e As EventArgs) Handles Tloopcnt.TextChanged
-        Dim il As Object
-        il = Val(Tloopcnt.Text)
-        Dim iload1 As Object
-        iload1 = Val(MonitorForm.TBload1.Text)
         ' Array size is the loop count scaled by each load percentage, e.g. 10000 * 25 / 100 =
         ' 2500. Val turns empty or non-numeric text into 0.
         MonitorForm.TBasize1.Text = (Val(Tloopcnt.Text) * Val(MonitorForm.TBload1.Text)) / 100

@@ -1667,7 +1667,6 @@ L1:
         str_a(2) = Str(astr(2))
         str_a(3) = Str(astr(3))
         str_a(4) = Str(astr(4))
-        Dim zfork = astr(4)
         For i1 = 1 To np
             state1(i1) = StartSt
             state2(i1) = 0

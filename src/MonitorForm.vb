@@ -39,7 +39,6 @@ Public Class MonitorForm
     ''' </summary>
     Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
 
-        Dim worker As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
         Dim trace As Integer = 0
         If trace_pp = 1 Then
             trace = 1
@@ -73,7 +72,6 @@ Public Class MonitorForm
 
     Private Sub BackgroundWorker2_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
 
-        Dim worker As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
         Dim trace As Integer = 0
         If trace_pp = 1 Then
             trace = 1
@@ -100,7 +98,6 @@ Public Class MonitorForm
 
     Private Sub BackgroundWorker3_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker3.DoWork
 
-        Dim worker As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
         Dim trace As Integer = 0
         If trace_pp = 1 Then
             trace = 1
